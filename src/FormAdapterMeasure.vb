@@ -101,7 +101,6 @@ Partial Public Class FormAdapterMeasure
 #Region "Member Variables - Measure PA-HIRES"
     'Member variables - PSU / Function Measure
     Private active_adapter_mode As CalibratorLimits.AdapterModes
-    Private adapter_aux_value As Double
     ''' <summary>
     ''' The As clause applies to every name in the list, so all five are Double and start at 0.
     ''' </summary>

@@ -222,8 +222,8 @@ Partial Class FormCalibration
             ButtonMenu.Top = softkeyTop + i * softkeyVerticalSpacing
             ButtonMenu.Width = softkeyWidth
             ButtonMenu.Height = softkeyHeight
-            AddHandler ButtonMenu.Click, AddressOf MenuButton_single_click
-            AddHandler ButtonMenu.DoubleClick, AddressOf MenuButton_double_click
+            AddHandler ButtonMenu.Click, Sub(s, a) MenuButton(Array.IndexOf(MenuButtons, s))
+            AddHandler ButtonMenu.DoubleClick, Sub(s, a) MenuButton(Array.IndexOf(MenuButtons, s))
             panelFunctions.Controls.Add(ButtonMenu)
 
         Next

@@ -244,7 +244,7 @@ Partial Public Class FormCalibration
                     'Make sure we are in the correct output mode for bandwidth calibration (calibrator.range = 119)
                     ' and configure the first calibration point
                     If calibrator.Range <> 119 Then
-                        calibrator.Range = 119
+                        calibrator.set_range(119)
                         FormMessage.ShowAutoCloseMessage(translate("Initialising High Bandwidth Mode") + "...", 12.0, False, False)
                     End If
                     ConfigureCalpoint(ListBoxCalpoints.SelectedIndex, False, 0D)
@@ -254,7 +254,7 @@ Partial Public Class FormCalibration
 
             ElseIf listBoxFunctions.SelectedItem.ToString = "Adapter Interface" Then 'Adapter Interface
                 If calibrator.Range <> 137 Then 'Make sure we are in the correct calibrator output mode, device range in this case
-                    calibrator.Range = 137
+                    calibrator.set_range(137)
                 End If
 
                 ConfigureCalpoint(ListBoxCalpoints.SelectedIndex, False, 0D)

@@ -26,6 +26,11 @@ Partial Public Class FormCalibration
         CalMenu
     End Enum
 
+    ' "Select" is soft key 3 on the SelectMenu page.
+    Private Enum ControlButtons
+        ENTER_BUTTON = 3
+    End Enum
+
     Private Delegate Sub SerialCommandCallback(ByVal e As SerialInputEventArgs)
 
 #End Region ' Objects

@@ -588,3 +588,8 @@ Friend Class MiniCircuitsSSG
     End Sub
 
 End Class
+
+''' <summary>
+''' The callback a child form runs when it closes (RunOnClose / RunOnQuit).
+''' </summary>
+Public Delegate Sub voidDelegate()
