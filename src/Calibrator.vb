@@ -138,6 +138,14 @@ Public Class Calibrator
     End Enum
 
     ''' <summary>
+    ''' Codes for Settings.selected_function: -1 = nothing pending, 51 = function select.
+    ''' </summary>
+    Public Enum Functions
+        blank = -1
+        Calibrator = 51
+    End Enum
+
+    ''' <summary>
     ''' Indexes into a range's calibration factor list, matching the P, N, Z and MISCCAL commands in
     ''' setCalfactor.
     ''' </summary>

@@ -40,6 +40,10 @@ Public Class CalibratorPort
         ' opened.
         port.Open()
         read_lock = False
+        ' Mono never raises DataReceived, so a background thread hands each waiting line to it.
+        Dim reader As New System.Threading.Thread(AddressOf read_waiting_lines)
+        reader.IsBackground = True
+        reader.Start()
 
 
     End Sub
@@ -67,6 +71,16 @@ Public Class CalibratorPort
         End If
 
 
+    End Sub
+
+    Private Sub read_waiting_lines()
+        Do
+            If Not read_lock AndAlso port.BytesToRead > 0 Then
+                port_DataReceived(port, Nothing)
+            Else
+                System.Threading.Thread.Sleep(20)
+            End If
+        Loop
     End Sub
 
     Public Function send_string_and_readline(ByVal s As String) As String

@@ -133,6 +133,10 @@ Friend Class File_io
             Dim tkns() As String
 
             If Settings.selected_language <> "" Then
+                ' The name is saved lower-cased, so the file is found by its name as it stands on disk.
+                For Each f As String In Directory.GetFiles(Settings.LangPath, "*.4000lang")
+                    If LCase(Path.GetFileNameWithoutExtension(f)) = LCase(Settings.selected_language) Then Settings.selected_language = Path.GetFileNameWithoutExtension(f)
+                Next
                 If File.Exists(Settings.LangPath & "\" & Settings.selected_language & ".4000lang") Then
 
                     Dim sReader As StreamReader = File.OpenText(Settings.LangPath & "\" & Settings.selected_language & ".4000lang")
@@ -241,8 +245,9 @@ System.Globalization.CultureInfo.CurrentCulture.TextInfo
                 If pfileInfo.Name.Contains(file_extension) Then
                     wname = pfileInfo.Name.Substring(0, pfileInfo.Name. _
                         LastIndexOf("."c))
-                    ' Entries are shown upper-cased and without the extension.
-                    CName.Items.Add(UCase(wname))
+                    ' Entries are shown without the extension, named as on disk, since callers open
+                    ' the file by the entry.
+                    CName.Items.Add(wname)
 
                 End If
             Next

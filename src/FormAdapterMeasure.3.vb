@@ -185,8 +185,8 @@ Partial Public Class FormAdapterMeasure
             button.Height = Settings.softkeyHeight
             ' Copy of i taken per pass so each handler keeps its own button number. A lambda
             ' capturing the For variable i would see its value after the loop ends.
-            AddHandler button.Click, Sub(sender, args) MenuButton_Click(index)
-            AddHandler button.DoubleClick, Sub(sender, args) MenuButton_DoubleClick(index)
+            AddHandler button.Click, Sub(sender, args) MenuButton(index)
+            AddHandler button.DoubleClick, Sub(sender, args) MenuButton(index)
             panelFunctions.Controls.Add(button)
         Next
     End Sub
@@ -226,8 +226,8 @@ Partial Public Class FormAdapterMeasure
             button.Height = 70
             ' Same per-button copy of i as in InitialiseMenu, so each aux button reports its own
             ' position 0 to 14.
-            AddHandler button.Click, Sub(sender, args) AuxMenuButton_Click(index)
-            AddHandler button.DoubleClick, Sub(sender, args) AuxMenuButton_DoubleClick(index)
+            AddHandler button.Click, Sub(sender, args) MenuAuxButton(index)
+            AddHandler button.DoubleClick, Sub(sender, args) MenuAuxButton(index)
             panelAux.Controls.Add(button)
             auxButtonList.Add(button)
             ' Advances by the button width plus a 10-pixel gap. With width 80 the seventh button

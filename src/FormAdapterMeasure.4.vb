@@ -35,8 +35,8 @@ Partial Public Class FormAdapterMeasure
             menuButton.Top = (rowCount * Buttonwidth) + 20
             menuButton.Width = Buttonwidth
             menuButton.Height = 70
-            AddHandler menuButton.Click, AddressOf voltButtonList_MenuClick
-            AddHandler menuButton.DoubleClick, AddressOf voltButtonList_MenuDoubleClick
+            AddHandler menuButton.Click, Sub(sender, args) MenuVoltButton(buttonIndex)
+            AddHandler menuButton.DoubleClick, Sub(sender, args) MenuVoltButton(buttonIndex)
             PanelVoltage.Controls.Add(menuButton)
             voltButtonList.Add(menuButton)
             ' There is a 10-pixel gap between buttons, so the third button in a row sits at x = 10
@@ -114,31 +114,31 @@ Partial Public Class FormAdapterMeasure
             helpForm.Show()
             helpForm.Refresh()
             If active_adapter_mode = AdapterModes.low_current_psu Then
-                helpForm.set_picture("connections_EA3023")
+                helpForm.picture = "connections_EA3023"
                 helpForm.SetHeading(translate("EA3023 PSU Calibration Adapter Connection Diagram"))
             ElseIf active_adapter_mode = AdapterModes.high_current_psu Then
-                helpForm.set_picture("connections_EA3025A")
+                helpForm.picture = "connections_EA3025A"
                 helpForm.SetHeading(translate("EA3025 PSU Calibration Adapter") & " " & translate("Connection Diagram"))
             ElseIf active_adapter_mode = AdapterModes.tc_measure Then
-                helpForm.set_picture("connections_thermo_measure")
+                helpForm.picture = "connections_thermo_measure"
                 helpForm.SetHeading(translate("Thermocouple Measurement") & " " & translate("Connection Diagram"))
             ElseIf active_adapter_mode = AdapterModes.electrometer Then
-                helpForm.set_picture("connections_EA008_resistance")
+                helpForm.picture = "connections_EA008_resistance"
                 helpForm.SetHeading(translate("EA008 High Resistance Measurement") & " " & translate("Connection Diagram"))
             ElseIf active_adapter_mode = AdapterModes.picoamp_measure Then
-                helpForm.set_picture("connections_EA008_current")
+                helpForm.picture = "connections_EA008_current"
                 helpForm.SetHeading(translate("EA008 PicoAmp Measurement") & " " & translate("Connection Diagram"))
             ElseIf active_adapter_mode = AdapterModes.enviro_humidity Then
                 ' Humidity and temperature share the EA016 picture.
-                helpForm.set_picture("connections_EA016")
+                helpForm.picture = "connections_EA016"
                 helpForm.SetHeading(translate("EA016 Humidity Measurement") & " " & translate("Connection Diagram"))
             ElseIf active_adapter_mode = AdapterModes.enviro_temp Then
-                helpForm.set_picture("connections_EA016")
+                helpForm.picture = "connections_EA016"
                 helpForm.SetHeading(translate("EA016 Temperature Measurement") & " " & translate("Connection Diagram"))
             Else
                 ' Modes without a diagram fall back to the EA3025A picture with a "not available"
                 ' heading.
-                helpForm.set_picture("connections_EA3025A")
+                helpForm.picture = "connections_EA3025A"
                 helpForm.SetHeading(translate("Connection Help Image Not Available"))
             End If
         Catch ex As Exception

@@ -500,6 +500,51 @@ Partial Public Class FormAdapterMeasure
 
     Private Delegate Sub SerialCommandCallback(ByVal e As SerialInputEventArgs)
 
+    ''' <summary>
+    ''' Serial events are marshalled onto the UI thread and dropped once adapter_mode_exit has
+    ''' stopped serial processing. Typed digits fill the manual CJ value, and Enter sets it, the PSU
+    ''' load current or the electrometer test voltage. The knob steps the highlighted aux button.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+        ElseIf listenToSerialInput Then
+            Try
+                If e Is Nothing OrElse e.type = SerialInputEventArgs.EventType.Update Then
+                    UpdateNumberDisplay()
+                ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+                    If menuPage = menuPages.tc_cjc Then LabelMCJ.Text = CStr(e.value)
+                ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+                    ' The DC and AC keys send "0Hz" and "60Hz", which no page here takes.
+                    Dim v As String = CStr(e.value)
+                    If menuPage = menuPages.tc_cjc Then
+                        MenuButton(3)
+                    ElseIf v = "" Or v.EndsWith("Hz") Then
+                    ElseIf menuPage = menuPages.psu_3a_load Or menuPage = menuPages.psu_60a_load Then
+                        adapter_set_psu_load_current(v)
+                    ElseIf menuPage = menuPages.electrometer Then
+                        Dim i As Integer = Array.IndexOf(New Double() {50, 100, 250, 500, 1000}, Val(v))
+                        If i >= 0 Then MenuVoltButton(i)
+                    End If
+                ElseIf e.type = SerialInputEventArgs.EventType.Menu AndAlso CInt(e.value) < 5 Then
+                    MenuButton(Fix(e.value))
+                ElseIf (e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust) And panelAux.Visible Then
+                    Dim i As Integer = Array.FindIndex(auxmenuButtons, Function(b) b.ForeColor = Color.Yellow) + CInt(e.value)
+                    If i >= 0 AndAlso i < auxmenuButtons.Length AndAlso auxmenuButtons(i).Visible Then MenuAuxButton(i)
+                ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
+                    calibrator.turn_output_on(False)
+                    calibrator.getStatus()
+                    UpdateNumberDisplay()
+                End If
+            Catch
+            End Try
+        End If
+    End Sub
+
+    Private Sub turn_off_calibrator_output()
+        If calibrator.stateOutputOn Then calibrator.turn_output_off_message() : calibrator.getStatus()
+    End Sub
+
     Private Sub FormAdapters_Closed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
         ' The timer is stopped before Dispose, and the serial handler is detached, so no further
         ' tick or serial event reaches the closed form.

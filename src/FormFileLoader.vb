@@ -32,7 +32,7 @@ Public Class FormFileLoader
             Me.serialInputSource = serialInput
             ' The handler is removed again in the Closed handler. Any other place that adds it
             ' must remove it the same way, or the closed form keeps receiving serial events.
-            AddHandler serialInput.Update, AddressOf HandleSerialInputEvent
+            AddHandler serialInput.UpdateEvent, AddressOf HandleSerialInputEvent
             ' MenuButton ignores every press while this is False, including the dial and soft keys
             ' routed through the serial handler.
             listenToSerialInput = True
@@ -85,7 +85,7 @@ Public Class FormFileLoader
     End Sub
 
     Private Sub FormSettings_Closed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Closed
-        RemoveHandler Me.serialInputSource.Update, AddressOf HandleSerialInputEvent
+        RemoveHandler Me.serialInputSource.UpdateEvent, AddressOf HandleSerialInputEvent
         If (Me.DialogResult = Windows.Forms.DialogResult.Yes) Then
             Me.runonquit_Renamed.Invoke()
         Else
@@ -104,7 +104,7 @@ Public Class FormFileLoader
 
             For i As Integer = 0 To 4
                 Dim buttonIndex As Integer
-                b = New GradientFillButton(VkButton.Style.Layout31)
+                b = New GradientFillButton(12)
                 b.StartColor() = Color.FromArgb(20, 100, 160)
                 b.EndColor() = Color.FromArgb(20, 160, 200)
                 b.ForeColor = Color.White

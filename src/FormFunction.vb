@@ -816,6 +816,26 @@ Public Class FormFunction
     Private Delegate Sub SerialCommandCallback(ByVal e As SerialInputEventArgs)
 
     ''' <summary>
+    ''' Events are handled on the UI thread. Enter acts as Select, and the knob moves the selection
+    ''' within the entries of the page.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+        ElseIf e Is Nothing Then
+            ' Status redraws have nothing to show on this form.
+        ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+            MenuButton(3)
+        ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
+            If CInt(e.value) < 5 Then MenuButton(Fix(e.value))
+        ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+            ' Clockwise moves down with Increment and up with Digitadjust.
+            Dim new_index As Integer = Selected_Menu_Index + CInt(e.value) * If(e.type = SerialInputEventArgs.EventType.Increment, 1, -1)
+            If new_index >= 1 And new_index <= Max_Menu_Index Then SetMenuSelection(new_index)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Values must stay 0 to 11 and match the MenuItemArray rows. MainMenu2 has a row of "None"
     ''' entries.
     ''' </summary>

@@ -114,7 +114,8 @@ Partial Public Class FormMeasure
 
     Private Sub detect_dmm_com_7()
         Dim timer12 As Integer = 0
-        ' This loop has no timeout and does not return until a port named exactly "COM7" exists.
+        ' This loop has no timeout and does not return until a port, or a file in the working folder,
+        ' named exactly "COM7" exists.
         ' Sleep plus DoEvents keeps the form painting while the two labels blink once per second.
         While Not com7_exists()
             panel_connect_dmm.Visible = True
@@ -151,7 +152,7 @@ Partial Public Class FormMeasure
 
     Private Function com7_exists() As Boolean
         Dim port As String
-        Dim comProduct = False
+        Dim comProduct = File.Exists("COM7")
         For Each port In System.IO.Ports.SerialPort.GetPortNames()
             If port = "COM7" Then comProduct = True
         Next
@@ -174,8 +175,8 @@ Partial Public Class FormMeasure
             newButton.Top = Settings.softkeyTop + i * Settings.softkeyVerticalSpacing
             newButton.Width = Settings.softkeyWidth
             newButton.Height = Settings.softkeyHeight
-            AddHandler newButton.Click, AddressOf StdButtonClick
-            AddHandler newButton.DoubleClick, AddressOf StdButtonDoubleClick
+            AddHandler newButton.Click, Sub(sender, args) MenuButton(CInt(CType(sender, Control).Tag))
+            AddHandler newButton.DoubleClick, Sub(sender, args) MenuButton(CInt(CType(sender, Control).Tag))
             panelButtons.Controls.Add(newButton)
         Next
         SetMenuPage(menuPages.Meter)

@@ -317,6 +317,60 @@ Partial Public Class FormMeasure
 
     End Sub
 
+    ''' <summary>
+    ''' Serial events are marshalled onto the UI thread. Typed digits fill LabelKeyInput and Enter
+    ''' stores the meter test result, or selects on the menu and summary. On a meter test the knob
+    ''' deviates the output digits and the digit keys step through the tests; on the menu and
+    ''' summary both move the selection.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+            Return
+        End If
+        Try
+            If e Is Nothing OrElse e.type = SerialInputEventArgs.EventType.Update Then
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+                LabelKeyInput.Text = CStr(e.value)
+            ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+                If menuPage = menuPages.Meter Then
+                    StoreProcedureItem()
+                    UpdateNumberDisplay()
+                ElseIf menuPage = menuPages.Menu Then
+                    MenuButton(4)
+                ElseIf menuPage = menuPages.Finish Then
+                    MenuButton(3)
+                End If
+            ElseIf e.type = SerialInputEventArgs.EventType.Menu AndAlso CInt(e.value) < 5 Then
+                MenuButton(Fix(e.value))
+            ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+                ' As in the other forms, clockwise moves down a list and digit adjust up moves up it.
+                Dim n As Integer = CInt(e.value)
+                If e.type = SerialInputEventArgs.EventType.Digitadjust Then n = -n
+                If menuPage = menuPages.Menu Then
+                    If Selected_Menu_Index + n >= 1 And Selected_Menu_Index + n <= 3 Then SetMenuSelection(Selected_Menu_Index + n)
+                ElseIf menuPage = menuPages.Finish Then
+                    DataGridReview.CurrentRowIndex = Math.Max(0, Math.Min(procedure.maxItems - 1, DataGridReview.CurrentRowIndex + n))
+                    HighlightGridLine(DataGridReview, DataGridReview.CurrentRowIndex)
+                ElseIf menuPage = menuPages.Meter And e.type = SerialInputEventArgs.EventType.Increment Then
+                    calibrator.incrementDigits(Calibrator.Digits.Main, n)
+                    UpdateNumberDisplay()
+                ElseIf menuPage = menuPages.Meter Then
+                    MenuButton(If(n < 0, 1, 2))
+                End If
+            ElseIf e.type = SerialInputEventArgs.EventType.Highlight And menuPage = menuPages.Meter Then
+                calibrator.highlightDigits(Calibrator.Digits.Main, e.value)
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
+                calibrator.turn_output_on(False)
+                calibrator.getStatus()
+                UpdateNumberDisplay()
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Public Sub HandleSerialInputEvent_dmm(ByVal e As SerialInputEventArgs)
         ' Serial events arrive on another thread. Invoke runs this method again on the UI thread
         ' and blocks the caller until it returns.

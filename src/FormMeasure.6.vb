@@ -14,6 +14,11 @@ Partial Public Class FormMeasure
         dmm_search
     End Enum
 
+    Friend Enum startup_function
+        PROCEDURE = 52
+        REPORT = 55
+    End Enum
+
 #End Region
 
 #Region " Display Calculated Value"

@@ -208,10 +208,10 @@ Public Class FormMenu
 
                             Select Case Me.ListBoxLang.SelectedIndex
                                 Case 0
-                                    File_io.create_save_file("specification_view_mode", "0")
+                                    File_io.create_save_file("specificiation_display_mode", "0")
                                     specificationDisplayMode = 0
                                 Case 1
-                                    File_io.create_save_file("specification_view_mode", "1")
+                                    File_io.create_save_file("specificiation_display_mode", "1")
                                     specificationDisplayMode = 1
                             End Select
                             FormMessage.ShowAutoCloseMessage(translate("Settings Updated"), 1, True, False)
@@ -1842,6 +1842,33 @@ Public Class FormMenu
     End Sub
 
     Private Delegate Sub SerialCommandCallback(ByVal e As SerialInputEventArgs)
+    ''' <summary>
+    ''' Events are handled on the UI thread. Typed text goes to the input box, Enter acts as
+    ''' Select, and the knob moves the list selection when a list is shown, else the menu
+    ''' selection.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        If Me.InvokeRequired Then
+            Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+        ElseIf e Is Nothing Then
+            ' Status redraws have nothing to show on this form.
+        ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+            Me.LabelInput.Text = CStr(e.value)
+            Me.LabelInputMask.Text = StrDup(Len(Me.LabelInput.Text), "*")
+        ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+            MenuButton(3)
+        ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
+            If CInt(e.value) < 5 Then MenuButton(Fix(e.value))
+        ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+            ' Clockwise moves down the list with Increment and up with Digitadjust.
+            Dim stepBy As Integer = CInt(e.value) * If(e.type = SerialInputEventArgs.EventType.Increment, 1, -1)
+            If Me.ListBoxLang.Visible Then
+                If Me.ListBoxLang.SelectedIndex + stepBy >= 0 And Me.ListBoxLang.SelectedIndex + stepBy < Me.ListBoxLang.Items.Count Then Me.ListBoxLang.SelectedIndex += stepBy
+            ElseIf Not Me.PanelInput.Visible And Selected_Menu_Index + stepBy >= 1 And Selected_Menu_Index + stepBy <= Max_Menu_Index Then
+                SetMenuSelection(Selected_Menu_Index + stepBy)
+            End If
+        End If
+    End Sub
 
     Public Enum menuPages
         MainMenu = 0

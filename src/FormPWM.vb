@@ -285,6 +285,17 @@ Partial Public Class FormPWM
     AddHandler newButton.Click, AddressOf Me.ButtonHelp
     PanelStatus.Controls.Add(newButton)
   End Sub
+
+  Private Function ButtonHelp() As Boolean
+    Try
+      Dim helpForm As FormHelp = New FormHelp(calibrator, serialInput)
+      helpForm.Show()
+      helpForm.Refresh()
+      helpForm.picture = "connections_pwm"
+      helpForm.SetHeading(File_io.translate("Pulse Width Modulation / Duty Cycle Connection Diagram"))
+    Catch ex As Exception
+    End Try
+  End Function
 #End Region
 
 #Region "DISPLAY"
@@ -684,6 +695,51 @@ Partial Public Class FormPWM
   End Sub
 
 #End Region
+
+  ''' <summary>
+  ''' Serial events may arrive on another thread, so they are re-run on the UI thread. Typed values,
+  ''' knob turns and cursor moves act on the field picked by keys 0-3.
+  ''' </summary>
+  Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+    Try
+      If Me.InvokeRequired Then
+        Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+        Return
+      End If
+      Dim d As Calibrator.Digits = Calibrator.Digits.Main
+      Dim unit As String = ""
+      If controlWithFocus Is labelLevelDigits Then d = Calibrator.Digits.PWMLevel : unit = "V"
+      If controlWithFocus Is labelFreqDigits Then d = Calibrator.Digits.Frequency : unit = "Hz"
+      If controlWithFocus Is labelOffsetDigits Then d = Calibrator.Digits.PWMOffset : unit = "oV"
+      If e Is Nothing OrElse e.type = SerialInputEventArgs.EventType.Update Then
+        UpdateNumberDisplay()
+      ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+        labelKeyInput.Text = CStr(e.value)
+        PanelKeyInput.Visible = (labelKeyInput.Text <> "")
+      ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+        ' A value ending in a digit has no units, so the unit of the focused field is appended.
+        If CStr(e.value) <> "" Then
+          If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) Then unit = ""
+          calibrator.setValue(CStr(e.value) & unit, True, False)
+        End If
+        UpdateNumberDisplay()
+      ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
+        MenuButton(Fix(e.value))
+      ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+        calibrator.incrementDigits(d, CInt(e.value))
+        UpdateNumberDisplay()
+      ElseIf e.type = SerialInputEventArgs.EventType.Highlight Then
+        calibrator.highlightDigits(d, e.value)
+        UpdateNumberDisplay()
+      ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
+        calibrator.turn_output_on(False)
+        calibrator.getStatus()
+        UpdateNumberDisplay()
+      End If
+    Catch ex As Exception
+      FormMessage.ShowMessage(File_io.translate("A problem occurred whilst processing serial events"))
+    End Try
+  End Sub
 
   Friend Sub RunOnClose(ByVal runme As voidDelegate)
     runOnCloseCallback = runme

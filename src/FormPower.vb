@@ -294,6 +294,17 @@ Public Class FormPower
 
         Me.PanelStatus.Controls.Add(Button)
     End Sub
+    Private Function ButtonHelp() As Boolean
+        Try
+            Dim helpForm As FormHelp = New FormHelp(calibrator, serialInput)
+            helpForm.Show()
+            helpForm.Refresh()
+            ' No power diagram exists, so the "not available" fallback is shown.
+            helpForm.picture = "connections_EA3025A"
+            helpForm.SetHeading(File_io.translate("Connection Help Image Not Available"))
+        Catch ex As Exception
+        End Try
+    End Function
     Public Sub ResetSelectionColours()
         Me.labelMainDigits.ForeColor = Color.Black
         Me.labelMainDigits.BackColor = panelDigits.BackColor
@@ -597,6 +608,59 @@ Public Class FormPower
             End If
         Catch ex As Exception
 
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Serial events may arrive on another thread, so they are re-run on the UI thread. Typed
+    ''' values, knob turns and cursor moves act on the field picked by keys 0-3.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+                Return
+            End If
+            Dim d As Calibrator.Digits = Calibrator.Digits.Main
+            Dim unit As String = ""
+            If controlWithFocus Is labelCurrentDigits Then d = Calibrator.Digits.PowerCurrent : unit = "A"
+            If controlWithFocus Is labelFreqDigits Then d = Calibrator.Digits.Frequency : unit = "Hz"
+            If controlWithFocus Is labelPhaseDigits Then d = Calibrator.Digits.PowerPhase
+            If e Is Nothing OrElse e.type = SerialInputEventArgs.EventType.Update Then
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+                labelKeyInput.Text = CStr(e.value)
+                PanelKeyInput.Visible = (labelKeyInput.Text <> "")
+            ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+                ' A value ending in a digit has no units, so it goes to the field with the focus.
+                If CStr(e.value) <> "" Then
+                    If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) Then
+                        calibrator.setValue(CStr(e.value), True, False)
+                    ElseIf d = Calibrator.Digits.PowerPhase Then
+                        calibrator.setPowerPhase(CDec(e.value))
+                    Else
+                        calibrator.setValue(CStr(e.value) & unit, True, False)
+                    End If
+                End If
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
+                MenuButton(Fix(e.value))
+            ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+                calibrator.incrementDigits(d, CInt(e.value))
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Highlight Then
+                calibrator.highlightDigits(d, e.value)
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
+                calibrator.turn_output_on(False)
+                calibrator.getStatus()
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Ramp Then
+                progressBarRamp.Value = CInt(e.value)
+                progressBarRamp.Visible = CInt(e.value) < 100
+            End If
+        Catch ex As Exception
+            FormMessage.ShowMessage(File_io.translate("A problem occurred whilst processing serial events"))
         End Try
     End Sub
 

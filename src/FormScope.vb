@@ -1245,6 +1245,55 @@ Public Class FormScope
 #Region "INITIALISE FUNCTIONS"
 
     ''' <summary>
+    ''' Serial events may arrive on another thread, so they are re-run on the UI thread. While the
+    ''' function menu shows, the knob moves its selection; otherwise it changes the focused digits.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+                Return
+            End If
+            If Not listenToSerialInput Then Return
+            Dim d As calibrator.Digits = calibrator.Digits.Main
+            If controlWithFocus Is labelPowerDigits Then d = calibrator.Digits.ScopePower
+            If e Is Nothing OrElse e.type = SerialInputEventArgs.EventType.Update Then
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+                labelKeyInput.Text = CStr(e.value)
+                PanelKeyInput.Visible = (labelKeyInput.Text <> "")
+            ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+                If CStr(e.value) <> "" Then SetOutputValue(CStr(e.value))
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
+                MenuButton(Fix(e.value))
+            ElseIf (e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust) And panelFunctions.Visible Then
+                ' As in the other lists, digit-adjust moves the selection the opposite way.
+                Dim new_index As Integer = Selected_Function_Index + CInt(e.value) * If(e.type = SerialInputEventArgs.EventType.Increment, 1, -1)
+                If new_index >= 1 And new_index <= Max_Function_Index Then SetFunctionSelection(new_index)
+            ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+                calibrator.incrementDigits(d, CInt(e.value))
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Highlight Then
+                calibrator.highlightDigits(d, e.value)
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Rangekey Then
+                If CInt(e.value) = 1 Then calibrator.rangeUp() Else calibrator.rangeDn()
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
+                calibrator.turn_output_on(False)
+                calibrator.getStatus()
+                UpdateNumberDisplay()
+            ElseIf e.type = SerialInputEventArgs.EventType.Ramp Then
+                progressBarRamp.Value = CInt(e.value)
+                progressBarRamp.Visible = CInt(e.value) < 100
+            End If
+        Catch ex As Exception
+            FormMessage.ShowMessage(translate("A problem occurred whilst processing serial events"))
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Must be set before the form closes, because FormScope_Closed invokes it without a check.
     ''' </summary>
     Friend Sub RunOnClose(ByVal runme As voidDelegate)
@@ -1283,6 +1332,18 @@ Public Class FormScope
         PanelStatus.Controls.Add(button)
 
     End Sub
+
+    Private Function ButtonHelp() As Boolean
+        Try
+            Dim helpForm As FormHelp = New FormHelp(calibrator, serialInput)
+            helpForm.Show()
+            helpForm.Refresh()
+            ' No scope diagram exists, so the "not available" fallback is shown.
+            helpForm.picture = "connections_EA3025A"
+            helpForm.SetHeading(translate("Connection Help Image Not Available"))
+        Catch ex As Exception
+        End Try
+    End Function
 #End Region
 
 #Region "MISCELLANEOUS FUNCTIONS"

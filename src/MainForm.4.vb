@@ -83,173 +83,173 @@ Partial Public Class MainForm
         Dim PageMap(,) As String = New String(23, 4) {}
         'MAIN PAGES
         'MAIN menu page
-        PageMap(menuPages.main, 0) = File_io.translate("± Polarity")
-        PageMap(menuPages.main, 1) = File_io.translate("Range Hold")
-        PageMap(menuPages.main, 2) = File_io.translate("Neg To GND")
-        PageMap(menuPages.main, 3) = File_io.translate("Main Menu")
-        PageMap(menuPages.main, 4) = File_io.translate("Functions")
+        PageMap(menuPages.Home, 0) = File_io.translate("± Polarity")
+        PageMap(menuPages.Home, 1) = File_io.translate("Range Hold")
+        PageMap(menuPages.Home, 2) = File_io.translate("Neg To GND")
+        PageMap(menuPages.Home, 3) = File_io.translate("Main Menu")
+        PageMap(menuPages.Home, 4) = File_io.translate("Functions")
 
         'Main menu page without ± 
-        PageMap(menuPages.main_no_polarity, 0) = ""
-        PageMap(menuPages.main_no_polarity, 1) = File_io.translate("Range Hold")
-        PageMap(menuPages.main_no_polarity, 2) = File_io.translate("Neg To GND")
-        PageMap(menuPages.main_no_polarity, 3) = File_io.translate("Main Menu")
-        PageMap(menuPages.main_no_polarity, 4) = File_io.translate("Functions")
+        PageMap(menuPages.AC, 0) = ""
+        PageMap(menuPages.AC, 1) = File_io.translate("Range Hold")
+        PageMap(menuPages.AC, 2) = File_io.translate("Neg To GND")
+        PageMap(menuPages.AC, 3) = File_io.translate("Main Menu")
+        PageMap(menuPages.AC, 4) = File_io.translate("Functions")
 
         'Ohms menu
-        PageMap(menuPages.Ohms, 0) = File_io.translate("2 Wire")
-        PageMap(menuPages.Ohms, 1) = File_io.translate("4 Wire")
-        PageMap(menuPages.Ohms, 2) = File_io.translate("Simulated")
-        PageMap(menuPages.Ohms, 3) = File_io.translate("Neg To GND")
-        PageMap(menuPages.Ohms, 4) = File_io.translate("Back")
+        PageMap(menuPages.Resistance, 0) = File_io.translate("2 Wire")
+        PageMap(menuPages.Resistance, 1) = File_io.translate("4 Wire")
+        PageMap(menuPages.Resistance, 2) = File_io.translate("Simulated")
+        PageMap(menuPages.Resistance, 3) = File_io.translate("Neg To GND")
+        PageMap(menuPages.Resistance, 4) = File_io.translate("Back")
 
-        'Passive PRT menu
-        PageMap(menuPages.Passive_PRT_Menu, 0) = File_io.translate("Passive")
-        PageMap(menuPages.Passive_PRT_Menu, 1) = File_io.translate("Simulated")
-        PageMap(menuPages.Passive_PRT_Menu, 2) = ""
-        PageMap(menuPages.Passive_PRT_Menu, 3) = ""
-        PageMap(menuPages.Passive_PRT_Menu, 4) = File_io.translate("Back")
+        'Capacitance menu
+        PageMap(menuPages.Capacitance, 0) = File_io.translate("Passive")
+        PageMap(menuPages.Capacitance, 1) = File_io.translate("Simulated")
+        PageMap(menuPages.Capacitance, 2) = ""
+        PageMap(menuPages.Capacitance, 3) = ""
+        PageMap(menuPages.Capacitance, 4) = File_io.translate("Back")
 
-        PageMap(menuPages.range_menu, 0) = File_io.translate("Range Up")
-        PageMap(menuPages.range_menu, 1) = File_io.translate("Range Down")
-        PageMap(menuPages.range_menu, 2) = ""
-        PageMap(menuPages.range_menu, 3) = ""
-        PageMap(menuPages.range_menu, 4) = File_io.translate("Back")
+        PageMap(menuPages.Inductance, 0) = File_io.translate("Range Up")
+        PageMap(menuPages.Inductance, 1) = File_io.translate("Range Down")
+        PageMap(menuPages.Inductance, 2) = ""
+        PageMap(menuPages.Inductance, 3) = ""
+        PageMap(menuPages.Inductance, 4) = File_io.translate("Back")
 
 
         'TC Menu
-        PageMap(menuPages.TC_menu, 0) = File_io.translate("Auto CJ")
-        PageMap(menuPages.TC_menu, 1) = File_io.translate("Manual CJ")
-        PageMap(menuPages.TC_menu, 2) = ""
-        PageMap(menuPages.TC_menu, 3) = File_io.translate("TC Measure")
-        PageMap(menuPages.TC_menu, 4) = File_io.translate("Back")
+        PageMap(menuPages.Thermocouple, 0) = File_io.translate("Auto CJ")
+        PageMap(menuPages.Thermocouple, 1) = File_io.translate("Manual CJ")
+        PageMap(menuPages.Thermocouple, 2) = ""
+        PageMap(menuPages.Thermocouple, 3) = File_io.translate("TC Measure")
+        PageMap(menuPages.Thermocouple, 4) = File_io.translate("Back")
 
         'Set/Cancel Menu
-        PageMap(menuPages.Set_Cancel_Menu, 0) = ""
-        PageMap(menuPages.Set_Cancel_Menu, 1) = ""
-        PageMap(menuPages.Set_Cancel_Menu, 2) = ""
-        PageMap(menuPages.Set_Cancel_Menu, 3) = File_io.translate("Set")
-        PageMap(menuPages.Set_Cancel_Menu, 4) = File_io.translate("Cancel")
+        PageMap(menuPages.ManualCJC, 0) = ""
+        PageMap(menuPages.ManualCJC, 1) = ""
+        PageMap(menuPages.ManualCJC, 2) = ""
+        PageMap(menuPages.ManualCJC, 3) = File_io.translate("Set")
+        PageMap(menuPages.ManualCJC, 4) = File_io.translate("Cancel")
 
-        'CAPS menu
-        PageMap(menuPages.CAPS_Menu, 0) = File_io.translate("4 Wire")
-        PageMap(menuPages.CAPS_Menu, 1) = File_io.translate("Simulated")
-        PageMap(menuPages.CAPS_Menu, 2) = ""
-        PageMap(menuPages.CAPS_Menu, 3) = ""
-        PageMap(menuPages.CAPS_Menu, 4) = File_io.translate("Back")
+        'PRT menu
+        PageMap(menuPages.PRT, 0) = File_io.translate("4 Wire")
+        PageMap(menuPages.PRT, 1) = File_io.translate("Simulated")
+        PageMap(menuPages.PRT, 2) = ""
+        PageMap(menuPages.PRT, 3) = ""
+        PageMap(menuPages.PRT, 4) = File_io.translate("Back")
 
         'RPM Menu
-        PageMap(menuPages.RPM_menu, 0) = File_io.translate("100 RPM")
-        PageMap(menuPages.RPM_menu, 1) = File_io.translate("1000 RPM")
-        PageMap(menuPages.RPM_menu, 2) = File_io.translate("10000 RPM")
-        PageMap(menuPages.RPM_menu, 3) = File_io.translate("Menu")
-        PageMap(menuPages.RPM_menu, 4) = File_io.translate("Back")
+        PageMap(menuPages.RPM, 0) = File_io.translate("100 RPM")
+        PageMap(menuPages.RPM, 1) = File_io.translate("1000 RPM")
+        PageMap(menuPages.RPM, 2) = File_io.translate("10000 RPM")
+        PageMap(menuPages.RPM, 3) = File_io.translate("Menu")
+        PageMap(menuPages.RPM, 4) = File_io.translate("Back")
 
         'Freq source Menu
-        PageMap(menuPages.Freq_source_Menu, 0) = File_io.translate("Variable")
-        PageMap(menuPages.Freq_source_Menu, 1) = File_io.translate("10MHz Ref")
-        PageMap(menuPages.Freq_source_Menu, 2) = ""
-        PageMap(menuPages.Freq_source_Menu, 3) = ""
-        PageMap(menuPages.Freq_source_Menu, 4) = File_io.translate("Back")
+        PageMap(menuPages.Freq, 0) = File_io.translate("Variable")
+        PageMap(menuPages.Freq, 1) = File_io.translate("10MHz Ref")
+        PageMap(menuPages.Freq, 2) = ""
+        PageMap(menuPages.Freq, 3) = ""
+        PageMap(menuPages.Freq, 4) = File_io.translate("Back")
 
         'Freq Width type Menu
-        PageMap(menuPages.Freq_width_Menu, 0) = File_io.translate("Percentage")
-        PageMap(menuPages.Freq_width_Menu, 1) = File_io.translate("Frequency")
-        PageMap(menuPages.Freq_width_Menu, 2) = ""
-        PageMap(menuPages.Freq_width_Menu, 3) = ""
-        PageMap(menuPages.Freq_width_Menu, 4) = File_io.translate("Back")
+        PageMap(menuPages.PWM, 0) = File_io.translate("Percentage")
+        PageMap(menuPages.PWM, 1) = File_io.translate("Frequency")
+        PageMap(menuPages.PWM, 2) = ""
+        PageMap(menuPages.PWM, 3) = ""
+        PageMap(menuPages.PWM, 4) = File_io.translate("Back")
 
         'Turns Menu
-        PageMap(menuPages.Turns_menu, 0) = File_io.translate("2 Turn")
-        PageMap(menuPages.Turns_menu, 1) = File_io.translate("10 Turns")
-        PageMap(menuPages.Turns_menu, 2) = File_io.translate("50 Turns")
-        PageMap(menuPages.Turns_menu, 3) = ""
-        PageMap(menuPages.Turns_menu, 4) = File_io.translate("Back")
+        PageMap(menuPages.EA002_COIL, 0) = File_io.translate("2 Turn")
+        PageMap(menuPages.EA002_COIL, 1) = File_io.translate("10 Turns")
+        PageMap(menuPages.EA002_COIL, 2) = File_io.translate("50 Turns")
+        PageMap(menuPages.EA002_COIL, 3) = ""
+        PageMap(menuPages.EA002_COIL, 4) = File_io.translate("Back")
 
         '***FUNCTION PAGES***
         'Main menu page
-        PageMap(menuPages.Main_functions, 0) = File_io.translate("± Polarity")
-        PageMap(menuPages.Main_functions, 1) = File_io.translate("Range Hold")
-        PageMap(menuPages.Main_functions, 2) = File_io.translate("Neg To GND")
-        PageMap(menuPages.Main_functions, 3) = ""
-        PageMap(menuPages.Main_functions, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationDC, 0) = File_io.translate("± Polarity")
+        PageMap(menuPages.workstationDC, 1) = File_io.translate("Range Hold")
+        PageMap(menuPages.workstationDC, 2) = File_io.translate("Neg To GND")
+        PageMap(menuPages.workstationDC, 3) = ""
+        PageMap(menuPages.workstationDC, 4) = File_io.translate("Function")
 
         'Main menu page without ±
-        PageMap(menuPages.Main_no_polarity_function, 0) = ""
-        PageMap(menuPages.Main_no_polarity_function, 1) = File_io.translate("Range Hold")
-        PageMap(menuPages.Main_no_polarity_function, 2) = File_io.translate("Neg To GND")
-        PageMap(menuPages.Main_no_polarity_function, 3) = File_io.translate("Main Menu")
-        PageMap(menuPages.Main_no_polarity_function, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationAC, 0) = ""
+        PageMap(menuPages.workstationAC, 1) = File_io.translate("Range Hold")
+        PageMap(menuPages.workstationAC, 2) = File_io.translate("Neg To GND")
+        PageMap(menuPages.workstationAC, 3) = File_io.translate("Main Menu")
+        PageMap(menuPages.workstationAC, 4) = File_io.translate("Function")
 
         'Ohms menu
-        PageMap(menuPages.Ohms_funtions, 0) = File_io.translate("2 Wire")
-        PageMap(menuPages.Ohms_funtions, 1) = File_io.translate("Simulated")
-        PageMap(menuPages.Ohms_funtions, 2) = ""
-        PageMap(menuPages.Ohms_funtions, 3) = File_io.translate("Neg To GND")
-        PageMap(menuPages.Ohms_funtions, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationRes, 0) = File_io.translate("2 Wire")
+        PageMap(menuPages.workstationRes, 1) = File_io.translate("Simulated")
+        PageMap(menuPages.workstationRes, 2) = ""
+        PageMap(menuPages.workstationRes, 3) = File_io.translate("Neg To GND")
+        PageMap(menuPages.workstationRes, 4) = File_io.translate("Function")
 
         'TC Menu
-        PageMap(menuPages.TC_menu_functions, 0) = File_io.translate("Auto CJ")
-        PageMap(menuPages.TC_menu_functions, 1) = File_io.translate("Manual CJ")
-        PageMap(menuPages.TC_menu_functions, 2) = ""
-        PageMap(menuPages.TC_menu_functions, 3) = ""
-        PageMap(menuPages.TC_menu_functions, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationTC, 0) = File_io.translate("Auto CJ")
+        PageMap(menuPages.workstationTC, 1) = File_io.translate("Manual CJ")
+        PageMap(menuPages.workstationTC, 2) = ""
+        PageMap(menuPages.workstationTC, 3) = ""
+        PageMap(menuPages.workstationTC, 4) = File_io.translate("Function")
 
         'RPM Menu
-        PageMap(menuPages.RPM_menu_functions, 0) = File_io.translate("100 RPM")
-        PageMap(menuPages.RPM_menu_functions, 1) = File_io.translate("1000 RPM")
-        PageMap(menuPages.RPM_menu_functions, 2) = File_io.translate("10000 RPM")
-        PageMap(menuPages.RPM_menu_functions, 3) = File_io.translate("Menu")
-        PageMap(menuPages.RPM_menu_functions, 4) = File_io.translate("Back")
+        PageMap(menuPages.workstationRPM, 0) = File_io.translate("100 RPM")
+        PageMap(menuPages.workstationRPM, 1) = File_io.translate("1000 RPM")
+        PageMap(menuPages.workstationRPM, 2) = File_io.translate("10000 RPM")
+        PageMap(menuPages.workstationRPM, 3) = File_io.translate("Menu")
+        PageMap(menuPages.workstationRPM, 4) = File_io.translate("Back")
 
         'Turns Menu
-        PageMap(menuPages.Turns_menu_functions, 0) = File_io.translate("2 Turn")
-        PageMap(menuPages.Turns_menu_functions, 1) = File_io.translate("10 Turns")
-        PageMap(menuPages.Turns_menu_functions, 2) = File_io.translate("50 Turns")
-        PageMap(menuPages.Turns_menu_functions, 3) = ""
-        PageMap(menuPages.Turns_menu_functions, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationCoil, 0) = File_io.translate("2 Turn")
+        PageMap(menuPages.workstationCoil, 1) = File_io.translate("10 Turns")
+        PageMap(menuPages.workstationCoil, 2) = File_io.translate("50 Turns")
+        PageMap(menuPages.workstationCoil, 3) = ""
+        PageMap(menuPages.workstationCoil, 4) = File_io.translate("Function")
 
         'Insulation Resistance Menu
-        PageMap(menuPages.Ins_R_menu_function, 0) = File_io.translate("Resistance")
-        PageMap(menuPages.Ins_R_menu_function, 1) = File_io.translate("Voltage")
-        PageMap(menuPages.Ins_R_menu_function, 2) = File_io.translate("Null")
-        PageMap(menuPages.Ins_R_menu_function, 3) = ""
-        PageMap(menuPages.Ins_R_menu_function, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationIns, 0) = File_io.translate("Resistance")
+        PageMap(menuPages.workstationIns, 1) = File_io.translate("Voltage")
+        PageMap(menuPages.workstationIns, 2) = File_io.translate("Null")
+        PageMap(menuPages.workstationIns, 3) = ""
+        PageMap(menuPages.workstationIns, 4) = File_io.translate("Function")
 
         'EA008M Menu
-        PageMap(menuPages.EA008M, 0) = File_io.translate("Resistance")
-        PageMap(menuPages.EA008M, 1) = File_io.translate("Current")
-        PageMap(menuPages.EA008M, 2) = ""
-        PageMap(menuPages.EA008M, 3) = ""
-        PageMap(menuPages.EA008M, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationCont, 0) = File_io.translate("Resistance")
+        PageMap(menuPages.workstationCont, 1) = File_io.translate("Current")
+        PageMap(menuPages.workstationCont, 2) = ""
+        PageMap(menuPages.workstationCont, 3) = ""
+        PageMap(menuPages.workstationCont, 4) = File_io.translate("Function")
 
         'EA008M V Menu
-        PageMap(menuPages.EA008M_V, 0) = File_io.translate("Voltage")
-        PageMap(menuPages.EA008M_V, 1) = File_io.translate("Current")
-        PageMap(menuPages.EA008M_V, 2) = File_io.translate("Null")
-        PageMap(menuPages.EA008M_V, 3) = ""
-        PageMap(menuPages.EA008M_V, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationReadback, 0) = File_io.translate("Voltage")
+        PageMap(menuPages.workstationReadback, 1) = File_io.translate("Current")
+        PageMap(menuPages.workstationReadback, 2) = File_io.translate("Null")
+        PageMap(menuPages.workstationReadback, 3) = ""
+        PageMap(menuPages.workstationReadback, 4) = File_io.translate("Function")
 
         'Function A Menu
-        PageMap(menuPages.Function_A, 0) = ""
-        PageMap(menuPages.Function_A, 1) = ""
-        PageMap(menuPages.Function_A, 2) = ""
-        PageMap(menuPages.Function_A, 3) = ""
-        PageMap(menuPages.Function_A, 4) = File_io.translate("Local")
+        PageMap(menuPages.Remote, 0) = ""
+        PageMap(menuPages.Remote, 1) = ""
+        PageMap(menuPages.Remote, 2) = ""
+        PageMap(menuPages.Remote, 3) = ""
+        PageMap(menuPages.Remote, 4) = File_io.translate("Local")
 
         'Function B Menu
-        PageMap(menuPages.Function_B, 0) = File_io.translate("Null")
-        PageMap(menuPages.Function_B, 1) = ""
-        PageMap(menuPages.Function_B, 2) = ""
-        PageMap(menuPages.Function_B, 3) = ""
-        PageMap(menuPages.Function_B, 4) = File_io.translate("Function")
+        PageMap(menuPages.workstationVoltMeas, 0) = File_io.translate("Null")
+        PageMap(menuPages.workstationVoltMeas, 1) = ""
+        PageMap(menuPages.workstationVoltMeas, 2) = ""
+        PageMap(menuPages.workstationVoltMeas, 3) = ""
+        PageMap(menuPages.workstationVoltMeas, 4) = File_io.translate("Function")
 
         'Insulation Resistance Current Menu
-        PageMap(menuPages.Ins_R_menu_current, 0) = File_io.translate("Current")
-        PageMap(menuPages.Ins_R_menu_current, 1) = File_io.translate("Resistance")
-        PageMap(menuPages.Ins_R_menu_current, 2) = ""
-        PageMap(menuPages.Ins_R_menu_current, 3) = ""
-        PageMap(menuPages.Ins_R_menu_current, 4) = File_io.translate("Function")
+        PageMap(menuPages.EA008Adapter, 0) = File_io.translate("Current")
+        PageMap(menuPages.EA008Adapter, 1) = File_io.translate("Resistance")
+        PageMap(menuPages.EA008Adapter, 2) = ""
+        PageMap(menuPages.EA008Adapter, 3) = ""
+        PageMap(menuPages.EA008Adapter, 4) = File_io.translate("Function")
 
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '  Menu page switch statement
@@ -633,7 +633,8 @@ Partial Public Class MainForm
                 b.EndColor = buttonHighlightColour
                 b.ForeColor = buttonTextColour
             End If
-            AddHandler b.Click, AddressOf menuButton_Click
+            Dim idx As Integer = f
+            AddHandler b.Click, Sub(s, a) MenuButton(idx)
             b.Left = softkeyLeft
             ' The keys stack vertically one spacing apart. For example, key 2 sits at softkeyTop +
             ' 2 * softkeyVerticalSpacing.
@@ -669,9 +670,46 @@ Partial Public Class MainForm
             newHelpButton.Font = softkeyFont
         End If
 
-        AddHandler newHelpButton.Click, AddressOf button_Help_Click
+        AddHandler newHelpButton.Click, AddressOf ButtonHelp
         Me.PanelStatus.Controls.Add(newHelpButton)
     End Sub
+
+    ''' <summary>
+    ''' Opens the connection diagram for the present range. The first matching category wins, and
+    ''' anything unmatched gets the voltage diagram.
+    ''' </summary>
+    Private Function ButtonHelp() As Boolean
+        Try
+            Dim helpscreen As New FormHelp(calibrator, serialInput)
+            helpscreen.Show()
+            helpscreen.Refresh()
+            Dim r As Integer = calibrator.Range
+            Dim diagram As String = "voltage", heading As String = "Voltage"
+            If isVoltageRange(r) Then
+            ElseIf isCurrentRange(r) Then
+                ' AC current ranges up to 35 and DC current ranges up to 15 use the low current
+                ' diagram.
+                If (isACRange(r) And r <= 35) Or (Not isACRange(r) And r <= 15) Then diagram = "current_low" : heading = "Low Current" Else diagram = "current_high" : heading = "High Current"
+            ElseIf isResistanceRange(r) Then
+                If Calibrator.ohms_Mode = Calibrator.OhmsMode.FourWire Then diagram = "ohms_4_wire" : heading = "4-Wire Resistance" Else diagram = "ohms_2_wire" : heading = "2-Wire Resistance"
+            ElseIf isCapacitanceRange(r) Then
+                diagram = "capacitance" : heading = "Capacitance"
+            ElseIf isInductanceRange(r) Then
+                diagram = "inductance" : heading = "Inductance"
+            ElseIf isPWMRange(r) Then
+                diagram = "pwm" : heading = "Pulse Width Modulation / Duty Cycle"
+            ElseIf isFrequencyRange(r) Then
+                diagram = "frequency" : heading = "Frequency"
+            ElseIf isRPMRange(r) Then
+                diagram = "tacho" : heading = "Tachometer"
+            ElseIf isThermocoupleRange(r) Then
+                diagram = "thermo" : heading = "Thermocouple Simulation"
+            End If
+            helpscreen.picture = "connections_" & diagram
+            helpscreen.SetHeading(translate(heading & " Connection Diagram"))
+        Catch e As Exception
+        End Try
+    End Function
 
 
     Private Sub InitialiseAuxMenu()
@@ -718,7 +756,8 @@ Partial Public Class MainForm
                 c.ForeColor = buttonTextColour
             End If
 
-            AddHandler c.Click, AddressOf menuauxButton_Click
+            Dim idx As Integer = i
+            AddHandler c.Click, Sub(s, a) MenuAuxButton(idx)
             c.Left = nextButton_Left
             ' Rows are 70 pixels apart, starting 10 pixels down, which leaves a 20-pixel gap under
             ' each 50-pixel button. For example, button 7 is at row 1, Top = 1 * 70 + 10 = 80.

@@ -12,6 +12,54 @@ Partial Public Class MainForm
     Private Delegate Sub SerialCommandCallback(ByVal e As SerialInputEventArgs)
     Private Delegate Sub SerialCommandCallback_dmm(ByVal e As SerialInputEventArgs)
 
+    ''' <summary>
+    ''' Events are dropped while a child form is open, and are handled on the UI thread. The knob,
+    ''' cursor and a typed value act on the digits that have focus; on the manual cold junction
+    ''' page a typed value goes into LabelMCJ for Set.
+    ''' </summary>
+    Public Sub HandleSerialInputEvent(ByVal e As SerialInputEventArgs)
+        If Not Me.listenToSerialInput Then Exit Sub
+        If Me.InvokeRequired Then
+            Me.Invoke(New SerialCommandCallback(AddressOf HandleSerialInputEvent), New Object() {e})
+            Exit Sub
+        End If
+        Dim focus As Calibrator.Digits = If(controlWithFocus Is labelFreqDigits, Calibrator.Digits.Frequency, Calibrator.Digits.Main)
+        If e Is Nothing OrElse e.type = SerialInputEventArgs.EventType.Update Then
+            UpdateNumberDisplay()
+        ElseIf e.type = SerialInputEventArgs.EventType.Keypad Then
+            labelKeyInput.Text = CStr(e.value)
+            PanelKeyInput.Visible = labelKeyInput.Text <> ""
+        ElseIf e.type = SerialInputEventArgs.EventType.Value Then
+            If menuPage = menuPages.ManualCJC Then
+                LabelMCJ.Text = CStr(e.value)
+            ElseIf CStr(e.value) <> "" Then
+                ' A value without Hz typed while the frequency has focus is taken as a frequency.
+                If focus = Calibrator.Digits.Frequency And Not CStr(e.value).Contains("Hz") Then calibrator.setValue(CStr(e.value) & "Hz") Else calibrator.setValue(CStr(e.value))
+                UpdateNumberDisplay()
+            End If
+        ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
+            If CInt(e.value) < 5 Then MenuButton(Fix(e.value))
+        ElseIf e.type = SerialInputEventArgs.EventType.Increment Or e.type = SerialInputEventArgs.EventType.Digitadjust Then
+            calibrator.incrementDigits(focus, CInt(e.value))
+            UpdateNumberDisplay()
+        ElseIf e.type = SerialInputEventArgs.EventType.Highlight Then
+            calibrator.highlightDigits(focus, e.value)
+            UpdateNumberDisplay()
+        ElseIf e.type = SerialInputEventArgs.EventType.Rangekey Then
+            If CInt(e.value) = 1 Then calibrator.rangeUp() Else calibrator.rangeDn()
+            UpdateNumberDisplay()
+        ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
+            calibrator.turn_output_on(False)
+            calibrator.getStatus()
+            UpdateNumberDisplay()
+        ElseIf e.type = SerialInputEventArgs.EventType.OffsetStore Then
+            calibrator.storeOffset()
+            UpdateNumberDisplay()
+        ElseIf e.type = SerialInputEventArgs.EventType.Ramp Then
+            ramp_progress_PC = CInt(e.value)
+        End If
+    End Sub
+
     Public Enum menuPages
         Home
         AC

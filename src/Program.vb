@@ -105,6 +105,8 @@ NotInheritable Class Program
 
             Dim gpib_address As String = File_io.read_file("gpib_address")
             If gpib_address <> "" Then Settings.meterAddress = gpib_address
+            Dim sg_address As String = File_io.read_file("signal_generator_address")
+            If sg_address <> "" Then Settings.signalGeneratorIPAddress = System.Net.IPAddress.Parse(sg_address)
             Dim ss_disp_mode As String = File_io.read_file("specificiation_display_mode")
             ' Any value other than empty, "0" or "1" leaves the current mode unchanged.
             If ss_disp_mode = "" Then Settings.specificationDisplayMode = 0

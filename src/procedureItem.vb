@@ -116,6 +116,19 @@ Class ProcedureItem 'class for a step in a test procidure
         GENERAL
         PASSFAIL
         PRINT
+        METER_TEST = METER
+        test_meter = METER
+        MEASURE_TEST = MEASURE
+        test_measure = MEASURE
+    End Enum
+    Friend Enum IPTypes
+        ip_deviate
+        ip_kb_manual
+        ip_interface
+        ip_kb_deviate
+    End Enum
+    Friend Enum TestIPTypes
+        CUSTOM_ENTRY = IPTypes.ip_kb_manual
     End Enum
 
     Public Property Test() As Integer
