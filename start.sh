@@ -2,8 +2,8 @@
 # Starts the program under Mono against the hardware stand-in (stubs/), in a run folder ($RUN_DIR,
 # default ./run) holding the pty pairs COM6/DEV6, COM2/DEV2, COM7/DEV7, the panel FIFO and
 # standin.log. Builds what is missing or older than its sources, installs the shipped data to
-# /NANDFlash without overwriting changed files, and runs under xvfb-run (800x480) when DISPLAY is
-# unset, writing the display used to RUN/display.
+# /NANDFlash without overwriting changed files, and runs under xvfb-run when DISPLAY is unset
+# (1024x768: Mono places forms at 22,22 and cascades child forms, so 800x480 would cut them), writing the display used to RUN/display (its X authority to RUN/Xauthority).
 #   ./start.sh                  stand-in and program; the stand-in stops when the program exits
 #   ./start.sh --standin-only   prepares the run folder, starts the stand-in, prints nothing else
 #   ./start.sh --stop           stops what a --standin-only start left running
@@ -50,7 +50,7 @@ trap stop EXIT
 cd "$RUN" || exit 1
 run=(env MONO_IOMAP=all LD_PRELOAD="$BUILD/ptyshim.so" LD_LIBRARY_PATH="$BUILD${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}" mono "$EXE")
 if [ -z "$DISPLAY" ]; then
-	xvfb-run -a -s "-screen 0 800x480x24" sh -c 'echo "$DISPLAY" >display; exec "$@"' sh "${run[@]}"
+	xvfb-run -a -f "$RUN/Xauthority" -s "-screen 0 1024x768x24" sh -c 'echo "$DISPLAY" >display; exec "$@"' sh "${run[@]}"
 else
 	echo "$DISPLAY" >display; "${run[@]}"
 fi

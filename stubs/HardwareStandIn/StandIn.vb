@@ -129,12 +129,12 @@ Module StandIn
     End Function
 
     ' Mantissa and decimal exponent of v, with as many decimals as an Int32 mantissa holds.
-    Function Mantissa(ByVal v As Decimal, ByVal digits As Integer) As String
+    Function Mantissa(ByVal v As Decimal) As String
         Dim e As Integer = 0
         While e < 9 AndAlso Decimal.Truncate(v * CDec(10 ^ e)) <> v * CDec(10 ^ e) AndAlso Math.Abs(v * CDec(10 ^ (e + 1))) < Integer.MaxValue
             e += 1
         End While
-        Return CInt(Decimal.Round(v * CDec(10 ^ e))).ToString("X8") & e.ToString("X" & digits)
+        Return CInt(Decimal.Round(v * CDec(10 ^ e))).ToString("X8") & e.ToString("X2")
     End Function
 
     ' The CHKSTATE? answer (PROTOCOL.md 1.5): flags, range, value, frequency, then the adapter, PWM
@@ -143,23 +143,29 @@ Module StandIn
         Dim flags As Integer = If(outputOn, 1, 0) Or If(negGnd, 2, 0) Or If(ohmMode = 1, 4, 0) Or If(ohmMode = 2, 8, 0) Or
             If(powerMode, &H10, 0) Or If(capsSim, &H20, 0) Or If(manualCJ, &H100, 0) Or (tcType << 16)
         Dim f As Integer = CInt(Math.Min(If(range = 98 And manualCJ, cjTemp * 10, freq), Integer.MaxValue))
-        Dim s As String = "S" & flags.ToString("X8") & range.ToString("X2") & Mantissa(value, 2) & f.ToString("X8")
+        Dim s As String = "S" & flags.ToString("X8") & range.ToString("X2") & Mantissa(value) & f.ToString("X8")
         If adapterMode > 0 Then
             s &= adapterMode.ToString("X2") & adapterRange.ToString("X2") & "1"
         ElseIf range = 97 Then
             s &= CInt(pwmLevel * 1000).ToString("X4") & CInt(Math.Abs(pwmOffset) * 1000).ToString("X4") & If(pwmOffset < 0, "1", "0")
         ElseIf powerMode Then
-            s &= Mantissa(powerCurrent, 2) & CInt(phase * 100).ToString("X8") & vWave.ToString("X2") & iWave.ToString("X2") & "10"
+            s &= Mantissa(powerCurrent) & CInt(phase * 100).ToString("X8") & vWave.ToString("X2") & iWave.ToString("X2") & "10"
         End If
         Return s
     End Function
 
-    ' Scale from the command units of a range (the O value) to base units, for the multimeter.
+    ' Scale from the command units of a range (the O value) to base units, for the multimeter: the
+    ' prefix CalibratorLimits.prefixForCommand gives each range.
     Function CommandScale(ByVal r As Integer) As Decimal
         Select Case r
-            Case 1, 11, 21, 31, 151 To 155 : Return 0.001D
-            Case Else : Return 1D
+            Case 61 To 65, 151, 152, 189, 190 : Return 0.000000001D
+            Case 11, 31, 66, 67, 153 To 155, 191 To 196 : Return 0.000001D
+            Case 1, 21, 12 To 14, 32 To 34, 76 To 81, 104 To 107, 148, 197 To 201 : Return 0.001D
+            Case 46 To 48, 166 To 171 : Return 1000D
+            Case 49 To 51, 101, 146, 172 To 177 : Return 1000000D
+            Case 52, 178 : Return 1000000000D
         End Select
+        Return 1D
     End Function
 
     Function Measured() As Decimal
@@ -185,7 +191,7 @@ Module StandIn
             Case c = "U" : Return Setting("options", New String("1"c, 28))
             Case c = "SYSTEM:UNLOCK:STATUS" : Return "STATUS:2"
             Case c = "SYSTEM:UNLOCK:REMAINING" : Return "REMAINING:" & Setting("remaining", "30")
-            Case c = "SYSTEM:UNLOCK:CODE" : Return "CODE:" & Setting("code", "SI-0001-4A7C")
+            Case c = "SYSTEM:UNLOCK:CODE" : Return "CODE:" & Setting("code", "4A7C19")
             Case c.StartsWith("SYSTEM:UNLOCK") : Return "UNLOCK:REFUSED"
             Case c.StartsWith("SYSTEM:SETDATE ") AndAlso c.Length = 25
                 Dim d As Date
@@ -193,7 +199,10 @@ Module StandIn
             Case c.StartsWith("REPLY:L") : Return "OK"
             Case c = "PICTIME" : Return Now.Add(clockOffset).ToString("dd/MM/yy,HH:mm:ss", inv)
             Case c = "v"
-                Return Setting("v", CLng(If(adapterMode = 5, 4968000D, If(adapterMode = 6, 2250000D, Measured() * 1000000D))).ToString())
+                ' Cold junction 22.1 °C (counts / 10000) on range 98, 23 °C and 45 %RH from the
+                ' environment adapter, else the output in microvolts.
+                Dim counts As Decimal = If(range = 98, 221000D, If(adapterMode = 5, 4968000D, If(adapterMode = 6, 2250000D, Measured() * 1000000D)))
+                Return Setting("v", CLng(counts).ToString())
             Case c = "READ?" : Return "+23.45 C,+22.10 C"
             Case c = "Y" OrElse (c.StartsWith("Y") AndAlso IsNum(n))
                 Dim r As Integer = If(c = "Y", range, CInt(Num(n)))

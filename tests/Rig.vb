@@ -1,0 +1,62 @@
+''' <summary>
+''' Joins the program's own objects as Program.Main does (SerialInput, CalibratorPort on COM6,
+''' Calibrator) against the hardware stand-in that tests/run starts in the working folder, and
+''' reads what the stand-in logged. All tests share the one port, so they run one at a time.
+''' </summary>
+Public Module Rig
+    Private _cal As Global.Calibrator.Calibrator
+    Public serialInput As SerialInput
+
+    ' The xunit runner starts in the test assembly's folder; the ports and the log are in the run folder.
+    Sub New()
+        Directory.SetCurrentDirectory(Environment.GetEnvironmentVariable("RUN_DIR"))
+    End Sub
+
+    Public ReadOnly Property Cal As Global.Calibrator.Calibrator
+        Get
+            If _cal Is Nothing Then
+                serialInput = New SerialInput
+                _cal = New Global.Calibrator.Calibrator(New CalibratorPort(serialInput, "COM6"))
+                serialInput.calibrator = _cal
+            End If
+            Return _cal
+        End Get
+    End Property
+
+    ''' <summary>The size of the stand-in's log, to read what is logged after it.</summary>
+    Public Function Mark() As Long
+        Return New FileInfo("standin.log").Length
+    End Function
+
+    ''' <summary>The lines the stand-in logged since the mark for one link and direction, e.g. "COM6 &lt;".</summary>
+    Public Function Logged(ByVal since As Long, Optional ByVal link As String = "COM6 <") As List(Of String)
+        Dim text As String
+        Using s As New FileStream("standin.log", FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            s.Seek(since, SeekOrigin.Begin)
+            text = New StreamReader(s).ReadToEnd()
+        End Using
+        Return (From l In text.Split(ChrW(10)) Where l.Length > 13 AndAlso l.Substring(13).StartsWith(link & " ")
+                Select l.Substring(14 + link.Length)).ToList()
+    End Function
+
+    ''' <summary>Sends a line to the program unprompted, as the front panel does, through the stand-in's FIFO.</summary>
+    Public Sub Panel(ByVal line As String)
+        File.AppendAllText("panel", line & vbLf)
+    End Sub
+
+    ''' <summary>Waits up to ms for cond, pumping the message queue so Invoke and timers run.</summary>
+    Public Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 6000) As Boolean
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            If cond() Then Return True
+            Thread.Sleep(50)
+        Loop While Now < until
+        Return cond()
+    End Function
+
+    ''' <summary>Writes a stand-in setting (standin.&lt;name&gt;), or removes it when value is Nothing.</summary>
+    Public Sub StandInSetting(ByVal name As String, ByVal value As String)
+        If value Is Nothing Then File.Delete("standin." & name) Else File.WriteAllText("standin." & name, value)
+    End Sub
+End Module
