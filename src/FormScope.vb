@@ -90,6 +90,13 @@ Public Class FormScope
         controlWithFocus = labelMainDigits
         AddHandler serialInput.UpdateEvent, AddressOf HandleSerialInputEvent
         listenToSerialInput = True
+        ' The device passes touches on the entry labels to the panel; the desktop gives them to the labels.
+        For Each x As Control In panelFunctions.Controls
+            If x.Name Like "Label#*" Then
+                AddHandler x.MouseMove, Sub(s, a) panelFunctions_MouseMove(s, New MouseEventArgs(a.Button, a.Clicks, a.X + s.Left, a.Y + s.Top, a.Delta))
+                AddHandler x.Click, AddressOf panelFunctions_Click
+            End If
+        Next
 
         ' The other button panels and the debug panel copy this location and size, so it must be
         ' set first.
@@ -1281,7 +1288,8 @@ Public Class FormScope
                 If CInt(e.value) = 1 Then calibrator.rangeUp() Else calibrator.rangeDn()
                 UpdateNumberDisplay()
             ElseIf e.type = SerialInputEventArgs.EventType.OutputOn Then
-                calibrator.turn_output_on(False)
+                ' User initiated: the state is set at once, so the refresh below does not switch RF off again.
+                calibrator.turn_output_on(True)
                 calibrator.getStatus()
                 UpdateNumberDisplay()
             ElseIf e.type = SerialInputEventArgs.EventType.Ramp Then
