@@ -187,7 +187,7 @@ Partial Class FormPower
         Me.labelCurrentDigits.ForeColor = System.Drawing.Color.Black
         Me.labelCurrentDigits.Location = New System.Drawing.Point(3, 88)
         Me.labelCurrentDigits.Name = "labelCurrentDigits"
-        Me.labelCurrentDigits.Size = New System.Drawing.Size(425, 75)
+        Me.labelCurrentDigits.Size = New System.Drawing.Size(425, 80)
         Me.labelCurrentDigits.Text = "2000.00A"
         Me.labelCurrentDigits.TextAlign = System.Drawing.ContentAlignment.TopRight
         '

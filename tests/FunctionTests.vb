@@ -1,0 +1,108 @@
+''' <summary>FormFunction, FormScope, FormPower and FormPWM, opened as MainForm opens them, against the stand-in.</summary>
+Public Class FunctionTests
+
+    Private Shared Function Ev(ByVal type As SerialInputEventArgs.EventType, ByVal value As Object) As SerialInputEventArgs
+        Return New SerialInputEventArgs(type, value)
+    End Function
+
+    Private Shared Function Text(ByVal f As Form, ByVal name As String) As String
+        Return f.Controls.Find(name, True)(0).Text
+    End Function
+
+    ''' <summary>Calls a Friend or Protected member, as the program's own code does.</summary>
+    Private Shared Sub Invoke(ByVal o As Object, ByVal name As String, ByVal arg As Object)
+        o.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(o, New Object() {arg})
+    End Sub
+
+    ''' <summary>Reads or writes a shared field of the program's Friend Settings module.</summary>
+    Private Shared Property Setting(ByVal name As String) As Object
+        Get
+            Return GetType(Global.Calibrator.Calibrator).Assembly.GetType("Calibrator.Settings").GetField(name).GetValue(Nothing)
+        End Get
+        Set(ByVal value As Object)
+            GetType(Global.Calibrator.Calibrator).Assembly.GetType("Calibrator.Settings").GetField(name).SetValue(Nothing, value)
+        End Set
+    End Property
+
+    ''' <summary>Shows a form as MainForm does and runs the steps; the form is closed and disposed after.</summary>
+    Private Shared Function Run(ByVal f As Form, ByVal steps As Action(Of Form)) As Boolean
+        Dim closed As Boolean = False
+        Invoke(f, "RunOnClose", New voidDelegate(Sub() closed = True))
+        f.Show()
+        Try
+            steps(f)
+        Finally
+            If Not closed Then f.Close()
+            f.Dispose()
+        End Try
+        Return closed
+    End Function
+
+    <Fact>
+    Public Sub FunctionMenuKnobAndSelectPicksACVoltage()
+        Cal.set_range(1)
+        Setting("selected_function") = -1
+        Dim m As Long = Mark()
+        Dim closed As Boolean = Run(New FormFunction(Cal, serialInput), Sub(f)
+            Dim h As FormFunction = CType(f, FormFunction)
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, ""))
+            Assert.Equal("Voltage Menu", Text(f, "labelHeading"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 1))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, ""))
+        End Sub)
+        Assert.True(closed)
+        Assert.Equal(21, Cal.Range)
+        Assert.Equal(New String() {"S1", "r21", "CHKSTATE?"}, Logged(m).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub FunctionMenuTouchOnAnEntryLabelSelectsIt()
+        Setting("selected_function") = -1
+        Run(New FormFunction(Cal, serialInput), Sub(f)
+            Dim label10 As Control = f.Controls.Find("Label10", True)(0)
+            ' Power Calibration (entry 10): a move then a click on the label, as a touch gives them.
+            Invoke(label10, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 20, 10, 0))
+            Invoke(label10, "OnClick", EventArgs.Empty)
+            Assert.Equal("Power Menu", Text(f, "labelHeading"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FunctionMenuAdapterAndMainMenuCodes()
+        Setting("selected_function") = -1
+        Run(New FormFunction(Cal, serialInput, True), Sub(f)
+            Dim h As FormFunction = CType(f, FormFunction)
+            Assert.Equal("Adapter Menu", Text(f, "labelHeading"))
+            ' EA3023 (entry 8) closes with code 21.
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 7))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, ""))
+        End Sub)
+        Assert.Equal(21, Setting("selected_function"))
+        Run(New FormFunction(Cal, serialInput), Sub(f) CType(f, FormFunction).HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 2)))
+        Assert.Equal(62, Setting("selected_function"))
+        Setting("selected_function") = -1
+    End Sub
+
+    <Fact>
+    Public Sub PowerFieldsTypedOnTheKeypadAndExit()
+        Cal.GetType().GetMethod("setPowerMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True, False})
+        Dim m As Long = Mark()
+        Dim closed As Boolean = Run(New FormPower(Cal, serialInput), Sub(f)
+            Dim h As FormPower = CType(f, FormPower)
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "0.6"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "30"))
+            Assert.Equal("0.600000A", Text(f, "labelCurrentDigits"))
+            Assert.Contains("30.0", Text(f, "labelPhaseDigits"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))
+        End Sub)
+        Assert.True(closed)
+        Assert.Equal(51, Setting("selected_function"))
+        Setting("selected_function") = -1
+        Dim sent As List(Of String) = Logged(m)
+        Assert.Contains("C0.6", sent)
+        Assert.Contains("M30", sent)
+        Assert.Equal("*RST", sent.Last(Function(l) l.StartsWith("*")))
+    End Sub
+End Class
