@@ -6,7 +6,7 @@ Public Class FunctionTests
     End Function
 
     Private Shared Function Text(ByVal f As Form, ByVal name As String) As String
-        Return f.Controls.Find(name, True)(0).Text
+        Return f.Controls.Find(name, True)(0).Text.Replace("&", "")
     End Function
 
     ''' <summary>Calls a Friend or Protected member, as the program's own code does.</summary>
@@ -104,5 +104,58 @@ Public Class FunctionTests
         Assert.Contains("C0.6", sent)
         Assert.Contains("M30", sent)
         Assert.Equal("*RST", sent.Last(Function(l) l.StartsWith("*")))
+    End Sub
+
+    <Fact>
+    Public Sub PWMFieldsTypedOnTheKeypadAndExit()
+        Cal.GetType().GetMethod("setPWMMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Dim m As Long = Mark()
+        Dim closed As Boolean = Run(New FormPWM(Cal, serialInput), Sub(f)
+            Dim h As FormPWM = CType(f, FormPWM)
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "25"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "2"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 2))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1000"))
+            Assert.Contains("25", Text(f, "labelMainDigits"))
+            Assert.Contains("1000", Text(f, "labelFreqDigits").Replace(",", ""))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))
+        End Sub)
+        Assert.True(closed)
+        Assert.Equal(51, Setting("selected_function"))
+        Setting("selected_function") = -1
+        Dim sent As List(Of String) = Logged(m)
+        Assert.Contains("F1000", sent)
+        Assert.True(sent.Exists(Function(l) l.StartsWith("PWM_LEVEL2")), String.Join(" ", sent))
+        Assert.Equal("*RST", sent.Last(Function(l) l.StartsWith("*")))
+    End Sub
+
+    <Fact>
+    Public Sub ScopeAmplitudeImpedanceWaveformTimebaseAndBack()
+        Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Dim m As Long = Mark()
+        Dim closed As Boolean = Run(New FormScope(Cal, serialInput), Sub(f)
+            Dim h As FormScope = CType(f, FormScope)
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))          ' Amplitude
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 0))          ' Impedance page
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 2))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))          ' Select 50 ohm
+            Assert.Equal("50Ω Impedance", Text(f, "LabelImp"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))          ' Frequency page
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 1))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))          ' Select DC
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))          ' Back to the list
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 1))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))          ' Timebase
+            Assert.Contains("/Div", Text(f, "labelRange"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))          ' Back: reset, function menu
+        End Sub)
+        Assert.True(closed)
+        Assert.Equal(51, Setting("selected_function"))
+        Setting("selected_function") = -1
+        Dim sent As List(Of String) = Logged(m).Where(Function(l) Not l.StartsWith("Y")).ToList()
+        Assert.Equal("r104", sent(0))
+        Assert.Equal(New String() {"G4", "G1", "r100", "O0", "H0", "*RST", "S1"}, sent.SkipWhile(Function(l) l = "r104").ToArray())
     End Sub
 End Class
