@@ -158,4 +158,34 @@ Public Class FunctionTests
         Assert.Equal("r104", sent(0))
         Assert.Equal(New String() {"G4", "G1", "r100", "O0", "H0", "*RST", "S1"}, sent.SkipWhile(Function(l) l = "r104").ToArray())
     End Sub
+
+    <Fact>
+    Public Sub ScopeHighBandwidthDrivesTheSignalGenerator()
+        Dim saved As Object = Setting("signalGeneratorIPAddress")
+        Setting("signalGeneratorIPAddress") = Net.IPAddress.Parse("127.0.0.1")
+        Try
+            Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+            Dim m As Long = Mark()
+            Run(New FormScope(Cal, serialInput), Sub(f)
+                Dim h As FormScope = CType(f, FormScope)
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 2))
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))      ' High Bandwidth: r119, socket
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1000")) ' MHz
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.OutputOn, True))
+                Assert.Equal(New String() {":PWR:RF:ON"}, Logged(m, "SSG <").Where(Function(l) l.StartsWith(":PWR:RF")).ToArray())
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))      ' Back: RF off
+            End Sub)
+            Dim ssg As List(Of String) = Logged(m, "SSG <")
+            ' -20 dBm at 1 GHz with the shipped table's correction of +0.19 dB.
+            Dim i As Integer = ssg.IndexOf(":FREQ:1000000000Hz")
+            Assert.True(i >= 0, String.Join(" ", ssg))
+            Assert.Equal(":PWR:-19.81", ssg(i + 2))
+            Assert.Equal(New String() {":PWR:RF:ON", ":PWR:RF:OFF"}, ssg.Where(Function(l) l.StartsWith(":PWR:RF")).ToArray())
+            Assert.Contains("r119", Logged(m))
+        Finally
+            Setting("signalGeneratorIPAddress") = saved
+            Cal.SSG_Close_Socket()
+            Cal.reset()
+        End Try
+    End Sub
 End Class
