@@ -1558,13 +1558,11 @@ Public Class SerialInput
                     Case 1
                         handle_cyvonia_command(command)
                     Case Else ' Unknown
-                        ' Anything that looks like SCPI goes to handle_scipi_command, and Return
-                        ' ends the whole line at once. Later ';' segments are not run, and the
-                        ' update at the end of this Sub is skipped because handle_scipi_command
-                        ' raises its own.
+                        ' Anything that looks like SCPI goes to handle_scipi_command, and the
+                        ' next ';' segment follows.
                         If command.Contains(":") Or command.StartsWith("OUTP") Or command.StartsWith("CURR") Or command.StartsWith("RES") Or command.StartsWith("CAP") Or command.StartsWith("POWE") Or command.StartsWith("VOLT") Or command.StartsWith("SOUR") Or command.StartsWith("MEAS") Or command.Contains("*IDN") Then
                             handle_scipi_command(command)
-                            Return
+                            Exit Select
                         Else
 
                             If command.Contains("ZRESZERO")
@@ -1795,7 +1793,7 @@ Public Class SerialInput
                 ' "ON" or "1" anywhere in the token is tested before "OFF", "0" and "?", so a
                 ' query token containing a digit switches the output instead of answering.
                 If command.Contains("ON") Or command.Contains("1") Then
-                    calibrator.turn_output_on(False)
+                    calibrator.turn_output_on(False) : calibrator.getStatus()
                 ElseIf command.Contains("OFF") Or command.Contains("0") Then
                     calibrator.turn_output_off_message()
                 ElseIf command.Contains("?") Then
