@@ -848,7 +848,7 @@ Public Class SerialInput
                     Select Case (outn.Length)
                         Case 2
                             calibrator.thermocouple_auto_cj = False
-                            calibrator.thermocouple_cj_temp = System.Convert.ToDouble(System.Convert.ToDecimal(outn(2)))
+                            calibrator.thermocouple_cj_temp = System.Convert.ToDouble(System.Convert.ToDecimal(outn(1)))
                             calibrator.send_thermocouple_cj_command(calibrator.thermocouple_auto_cj, calibrator.thermocouple_cj_temp)
                     End Select
 
