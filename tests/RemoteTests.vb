@@ -1,5 +1,12 @@
 ''' <summary>Remote control over the serial link: REMOTE/LOCAL lines and CMD: commands in the three emulation modes.</summary>
 Public Class RemoteTests
+    Implements IDisposable
+
+    ' setValue and the relays fill Cal's option cache; StartTests expects to read the options itself.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GetType(Global.Calibrator.Calibrator).GetField("installed_options", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).SetValue(Cal, Nothing)
+    End Sub
+
     ' Settings is Friend in the program: its shared fields are reached by name.
     Private Shared Function Setting(ByVal name As String) As Object
         Return GetType(SerialInput).Assembly.GetType("Calibrator.Settings").GetField(name).GetValue(Nothing)
