@@ -35,7 +35,7 @@ Public Class FunctionTests
             If Not closed Then f.Close()
             f.Dispose()
             ' The forms read the option string; drop the cache so later tests find it as at start-up.
-            Cal.GetType().GetField("installed_options", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Cal, Nothing)
+            ForgetOptions()
         End Try
         Return closed
     End Function

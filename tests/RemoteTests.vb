@@ -4,7 +4,7 @@ Public Class RemoteTests
 
     ' setValue and the relays fill Cal's option cache; StartTests expects to read the options itself.
     Public Sub Dispose() Implements IDisposable.Dispose
-        GetType(Global.Calibrator.Calibrator).GetField("installed_options", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).SetValue(Cal, Nothing)
+        ForgetOptions()
     End Sub
 
     ' Settings is Friend in the program: its shared fields are reached by name.

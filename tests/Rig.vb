@@ -41,7 +41,10 @@ Public Module Rig
 
     ''' <summary>Sends a line to the program unprompted, as the front panel does, through the stand-in's FIFO.</summary>
     Public Sub Panel(ByVal line As String)
-        File.AppendAllText("panel", line & vbLf)
+        ' Mono cannot open a FIFO for appending (it seeks), so it is opened for writing.
+        Using w As New StreamWriter(New FileStream("panel", FileMode.Open, FileAccess.Write, FileShare.ReadWrite))
+            w.Write(line & vbLf)
+        End Using
     End Sub
 
     ''' <summary>Waits up to ms for cond, pumping the message queue so Invoke and timers run.</summary>
@@ -54,6 +57,11 @@ Public Module Rig
         Loop While Now < until
         Return cond()
     End Function
+
+    ''' <summary>Empties Cal's cache of the option string, so the next option check asks U again.</summary>
+    Public Sub ForgetOptions()
+        Cal.GetType().GetField("installed_options", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Cal, Nothing)
+    End Sub
 
     ''' <summary>Writes a stand-in setting (standin.&lt;name&gt;), or removes it when value is Nothing.</summary>
     Public Sub StandInSetting(ByVal name As String, ByVal value As String)

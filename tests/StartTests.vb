@@ -2,6 +2,7 @@
 Public Class StartTests
     <Fact>
     Public Sub StartPathResetsReadsIdentityOptionsAndLock()
+        ForgetOptions()
         Dim m As Long = Mark()
         Cal.reset()
         Dim id As String = Cal.readId()
