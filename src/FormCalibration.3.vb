@@ -83,6 +83,7 @@ Partial Class FormCalibration
             LabelDial.Visible = debug_mode
 
             InitialiseMenu()
+            InitialiseHelpButton()
             SetFunctionPage(FunctionPages.Page1)
 
             ' display password menu if stored password is different from fixed passcode
@@ -831,15 +832,15 @@ Partial Class FormCalibration
                         testNominal = 0.0000001
                     Case Is = 66
                         testNominal = 0.000001
-                    Case Is = 67
+                    Case Is = 193
                         testNominal = 0.00001
-                    Case Is = 68
+                    Case Is = 195
                         testNominal = 0.0001
-                    Case Is = 69
+                    Case Is = 197
                         testNominal = 0.001
-                    Case Is = 70
+                    Case Is = 199
                         testNominal = 0.01
-                    Case Is = 71
+                    Case Is = 201
                         testNominal = 0.1
                 End Select
 

@@ -521,12 +521,12 @@ Partial Public Class FormCalibration
             ' dBm and measured -0.2 give 0.5.
             measured_amp = calibrator.SSG_Last_Amplitude - measured_amp
             new_ssg_corr = old_SSG_Corr + measured_amp
-            MiniCircuitsSSG.saveSSGCalfactors()
         Catch ex As Exception
             FormMessage.ShowAutoCloseMessage(File_io.translate("An error occurred while calculating calibration factor"), 1, False, False)
         End Try
         Try
             MiniCircuitsSSG.ssgCorrectionArray(Freq_Index, Amp_Index) = Convert.ToString(new_ssg_corr)
+            MiniCircuitsSSG.saveSSGCalfactors()
         Catch ex As Exception
             FormMessage.ShowAutoCloseMessage(File_io.translate("An error occurred while updating calibration factor array"), 1, False, False)
         End Try

@@ -268,7 +268,7 @@ Partial Public Class FormCalibration
                     ElseIf LCase(ListBoxCalpoints.SelectedItem.ToString) = "positive" Or LCase(ListBoxCalpoints.SelectedItem.ToString) = "full scale" Or LCase(ListBoxCalpoints.SelectedItem.ToString) = "two wire" Then
                         ' Active resistance and active capacitance use point 3 for full scale. All
                         ' other ranges use point 0.
-                        If (CalibratorLimits.isResistanceRange(calibrator.Range) And CalibratorLimits.isActiveResistanceRange(calibrator.Range)) Or (CalibratorLimits.isCapacitanceRange(calibrator.Range) And CalibratorLimits.isActiveCapacitanceRange(calibrator.Range)) Then
+                        If (CalibratorLimits.isResistanceRange(selected_range) And CalibratorLimits.isActiveResistanceRange(selected_range)) Or (CalibratorLimits.isCapacitanceRange(selected_range) And CalibratorLimits.isActiveCapacitanceRange(selected_range)) Then
                             ConfigureCalpoint(3, False, 0D)
                         Else
                             ConfigureCalpoint(0, False, 0D)
