@@ -552,6 +552,7 @@ Partial Class FormCalibration
                 selected_function = 62
                 Close()
             ElseIf menuPage = menuPages.PassMenu Then
+                serialInput.clear_keypad_buffer() ' a touch on Enter leaves the typed code in the keypad buffer
                 If LabelPass.Text <> "" Then
                     If CLng(LabelPass.Text) = System_Passcode Then
                         ' The entered passcode is stored only when Service_Enabled is set. Without

@@ -88,9 +88,15 @@ Public Class CalibrationTests
         Assert.True(Ctl("PanelPass").Visible)
         Keys("K45", "K45", "K4")
         Assert.True(Ctl("PanelPass").Visible)
-        Keys("K27", "K28", "K29", "K35", "K4")
-        Assert.True(WaitFor(Function() Not Ctl("PanelPass").Visible))
+        Keys("K27", "K28", "K29", "K35")
+        Dim enter As Control = Ctl("panelFunctions").Controls.Cast(Of Control)().First(Function(c) c.Text = "Enter")
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(enter, New Object() {EventArgs.Empty})
+        Assert.False(Ctl("PanelPass").Visible)
         Assert.Equal(Setting("System_Passcode"), Setting("Stored_Passcode"))
+        Keys("K25")                                  ' DC Voltage; the first digit asks about standby
+        AnswerBox("No")
+        Keys("K20")
+        Assert.Equal("0", Ctl("LabelWizMeasured").Text)
     End Sub
 
     <Fact>
@@ -223,7 +229,11 @@ Public Class CalibrationTests
     <Fact>
     Public Sub ConnectionHelpShowsTheRangeDiagramAndBackLeavesToTheMenu()
         Open()
-        Keys("K49", "K25")                           ' DC Current
+        Dim touched As Control = Ctl("LabelWizMenu2")         ' touch "DC Current"
+        Dim raise As Func(Of String, EventArgs, Object) = Function(n, a) GetType(Control).GetMethod(n, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(touched, New Object() {a})
+        raise("OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 0))
+        raise("OnClick", EventArgs.Empty)
+        Assert.Equal(11, Cal.Range)
         Dim help As Control = Ctl("PanelStatus").Controls.Cast(Of Control)().First(Function(c) c.Text = "Connection Help")
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(help, New Object() {EventArgs.Empty})
         Dim shown As FormHelp = Application.OpenForms.OfType(Of FormHelp)().Single()
