@@ -83,6 +83,15 @@ Partial Class FormCalibration
             LabelDial.Visible = debug_mode
 
             InitialiseMenu()
+            InitialiseHelpButton()
+
+            ' a touch on a function label acts on the menu panel beneath it
+            For Each c As Control In PanelWizardMenu.Controls
+                If c.Name.StartsWith("LabelWizMenu") Then
+                    AddHandler c.MouseMove, Sub(s, a) PanelWizardMenu_MouseMove(s, New MouseEventArgs(a.Button, a.Clicks, a.X + s.Left, a.Y + s.Top, a.Delta))
+                    AddHandler c.Click, AddressOf PanelWizardMenu_Click
+                End If
+            Next
             SetFunctionPage(FunctionPages.Page1)
 
             ' display password menu if stored password is different from fixed passcode
@@ -543,6 +552,7 @@ Partial Class FormCalibration
                 selected_function = 62
                 Close()
             ElseIf menuPage = menuPages.PassMenu Then
+                serialInput.clear_keypad_buffer() ' a touch on Enter leaves the typed code in the keypad buffer
                 If LabelPass.Text <> "" Then
                     If CLng(LabelPass.Text) = System_Passcode Then
                         ' The entered passcode is stored only when Service_Enabled is set. Without
@@ -831,15 +841,15 @@ Partial Class FormCalibration
                         testNominal = 0.0000001
                     Case Is = 66
                         testNominal = 0.000001
-                    Case Is = 67
+                    Case Is = 193
                         testNominal = 0.00001
-                    Case Is = 68
+                    Case Is = 195
                         testNominal = 0.0001
-                    Case Is = 69
+                    Case Is = 197
                         testNominal = 0.001
-                    Case Is = 70
+                    Case Is = 199
                         testNominal = 0.01
-                    Case Is = 71
+                    Case Is = 201
                         testNominal = 0.1
                 End Select
 
