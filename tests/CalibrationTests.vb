@@ -165,10 +165,7 @@ Public Class CalibrationTests
     Public Sub BandwidthLevelUpdatesTheHFScopeTable()
         Dim file As String = "/NANDFlash/CalFactors/HFScopeCal.4000cal"
         Dim before As String = IO.File.ReadAllText(file)
-        Dim address As Object = Setting("signalGeneratorIPAddress")
         Try
-            ' the generator's address, as Program.Main reads it
-            Setting("signalGeneratorIPAddress") = Net.IPAddress.Parse(IO.File.ReadAllText("/NANDFlash/Settings/signal_generator_address.dat").Trim())
             Open()
             Cal.set_range(119)
             Keys("K32", "K25")                       ' Next Menu, Oscilloscope
@@ -182,7 +179,6 @@ Public Class CalibrationTests
             Assert.Equal(CDec(before.Split(","c)(0)) + 0.2D, CDec(cell))
         Finally
             Cal.SSG_Close_Socket()
-            Setting("signalGeneratorIPAddress") = address
             IO.File.WriteAllText(file, before)
             Type.GetType("Calibrator.MiniCircuitsSSG, Calibrator").GetField("ssgCorrectionsLoaded").SetValue(Nothing, False)
         End Try

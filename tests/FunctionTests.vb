@@ -54,7 +54,7 @@ Public Class FunctionTests
         End Sub)
         Assert.True(closed)
         Assert.Equal(21, Cal.Range)
-        Assert.Equal(New String() {"S1", "r21", "CHKSTATE?"}, Logged(m).ToArray())
+        Assert.Equal(New String() {"S1", "r21", "CHKSTATE?"}, Logged(m).SkipWhile(Function(l) l = "r1").ToArray()) ' r1 may be logged after the mark
     End Sub
 
     <Fact>
@@ -163,8 +163,6 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub ScopeHighBandwidthDrivesTheSignalGenerator()
-        Dim saved As Object = Setting("signalGeneratorIPAddress")
-        Setting("signalGeneratorIPAddress") = Net.IPAddress.Parse("127.0.0.1")
         Try
             Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
             Dim m As Long = Mark()
@@ -185,7 +183,6 @@ Public Class FunctionTests
             Assert.Equal(New String() {":PWR:RF:ON", ":PWR:RF:OFF"}, ssg.Where(Function(l) l.StartsWith(":PWR:RF")).ToArray())
             Assert.Contains("r119", Logged(m))
         Finally
-            Setting("signalGeneratorIPAddress") = saved
             Cal.SSG_Close_Socket()
             Cal.reset()
         End Try

@@ -8,8 +8,11 @@ Public Module Rig
     Public serialInput As SerialInput
 
     ' The xunit runner starts in the test assembly's folder; the ports and the log are in the run folder.
+    ' Program.Main points the signal generator at the shipped setting (127.0.0.1); so do the tests,
+    ' so that none of them reaches the fixed address in Settings.vb.
     Sub New()
         Directory.SetCurrentDirectory(Environment.GetEnvironmentVariable("RUN_DIR"))
+        GetType(SerialInput).Assembly.GetType("Calibrator.Settings").GetField("signalGeneratorIPAddress").SetValue(Nothing, Net.IPAddress.Loopback)
     End Sub
 
     Public ReadOnly Property Cal As Global.Calibrator.Calibrator
