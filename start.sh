@@ -40,6 +40,8 @@ for n in 6 2 7; do
 	echo $! >>"$RUN/pids"
 done
 mkfifo "$RUN/panel"
+# The printer port LPT1: is a file in the run folder that the program prints into.
+[ -e "$RUN/LPT1:" ] || : >"$RUN/LPT1:"
 for i in $(seq 50); do [ -e "$RUN/DEV6" ] && [ -e "$RUN/DEV2" ] && [ -e "$RUN/DEV7" ] && break; sleep 0.1; done
 mono "$STANDIN" "$RUN" </dev/null >>"$RUN/standin.out" 2>&1 &
 echo $! >>"$RUN/pids"
