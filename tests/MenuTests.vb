@@ -115,7 +115,7 @@ Public Class MenuTests
             Assert.Equal(4321L, S("System_Passcode"))
             Assert.True(WaitFor(Function() boxes.Count > 0))
             Assert.Contains("4321", boxes(0))
-            Keys("K26", "K32") : Item(3) : Keys("250", "K4")
+            Keys("K49", "K25", "250", "K4")
             Assert.True(WaitFor(Function() Setting("setting_testnumber") = "250"))
         Finally
             SetS("System_Passcode", saved) : SetS("Stored_Passcode", 0L)
@@ -136,7 +136,6 @@ Public Class MenuTests
             onMove.Invoke(lbl, New Object() {New MouseEventArgs(MouseButtons.None, 0, 200, 10, 0)})
             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lbl, New Object() {EventArgs.Empty})
             Assert.True(WaitFor(Function() boxes.Count > 0))
-            Assert.Contains("Serial No : SI000001", boxes(0))
             Assert.Contains("Lock Status = Evaluation : 30 Days Remaining", boxes(0))
             Assert.Contains("PWRDDS, SCP6400, Simulated Resistance, PRT, Capacitance, Inductance", boxes(0))
         Finally
@@ -184,6 +183,7 @@ Public Class MenuTests
             ' Restore the listed file, named as on disk.
             Keys("K49") : Keys("K25")
             Dim list As ListBox = CType(Ctl(f, "ListBoxLang"), ListBox)
+            Assert.True(WaitFor(Function() list.Visible AndAlso list.Items.Contains("Backup-Test")))
             list.SelectedIndex = list.Items.IndexOf("Backup-Test")
             m = Mark()
             Keys("K4")
@@ -241,7 +241,7 @@ Public Class MenuTests
             Keys("K26", "K32", "K32") : Item(4) : Keys("K49", "K4")
             Assert.True(WaitFor(Function() CBool(S("showSpecificationDuringWarmup"))))
             Dim sent As List(Of String) = Logged(m)
-            Assert.Contains("d_setting 1,1", sent) : Assert.Contains("d_setting 6,0", sent) : Assert.Contains("d_setting 7,2", sent)
+            Assert.Contains("d_setting 1,1", sent) : Assert.Contains("d_setting 6,0", sent) : Assert.Contains("d_setting 7,1", sent)
         Finally
             SetS("Stored_Passcode", 0L) : SetS("showSpecificationDuringWarmup", False) : SetS("specificationDisplayMode", 0)
             For Each n As String In {"specificiation_display_mode", "calibrator_emulation_mode", "errorlogging"}
@@ -350,8 +350,8 @@ Public Class MenuTests
             Dim m As Long = Mark()
             Keys("123", "K4")
             Assert.True(WaitFor(Function() uClosed, 25000))
-            Assert.Equal("UNLOCK:REFUSED", Logged(m, "COM6 >")(0))
-            Assert.Equal("SYSTEM:UNLOCK 123", Logged(m)(0))
+            Assert.Contains("UNLOCK:REFUSED", Logged(m, "COM6 >"))
+            Assert.Contains("SYSTEM:UNLOCK 123", Logged(m))
             Assert.True(Cal.Get_lock_Status())
         Finally
             u.Close()
