@@ -11,6 +11,8 @@ Public Class ProcedureTests
     Private answer As String = "No"
     Private messages As New List(Of String)
     Private seen As New List(Of Form)
+    Private answered As New List(Of Form)
+    Private noter As New System.Threading.Timer(AddressOf Note, Nothing, 0, 40)
     Private temps As New List(Of String)
 
     Public Sub New()
@@ -21,8 +23,9 @@ Public Class ProcedureTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         answerTimer.Stop()
+        noter.Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If TypeOf f Is FormMeasure OrElse TypeOf f Is FormFileLoader Then f.Close()
+            If TypeOf f Is FormMeasure OrElse TypeOf f Is FormFileLoader OrElse TypeOf f Is FormMenu Then f.Close()
         Next
         For Each t As String In temps
             If File.Exists(t) Then File.Delete(t)
@@ -33,12 +36,27 @@ Public Class ProcedureTests
         Application.DoEvents()
     End Sub
 
-    ' Notes every message box and touches "answer" (or its only key) on those that wait for one.
+    ' Notes every message box, from another thread too since short ones block the UI thread
+    ' without pumping, and touches "answer" (or its only key) on those that wait for one.
+    Private Sub Note(ByVal state As Object)
+        SyncLock messages
+            Try
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If TypeOf f Is FormMessage AndAlso Not seen.Contains(f) Then
+                        seen.Add(f)
+                        messages.Add(f.Controls.Find("labelMessage", True)(0).Text)
+                    End If
+                Next
+            Catch
+            End Try
+        End SyncLock
+    End Sub
+
     Private Sub answerTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles answerTimer.Tick
+        Note(Nothing)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If TypeOf f Is FormMessage AndAlso f.Visible AndAlso Not seen.Contains(f) Then
-                seen.Add(f)
-                messages.Add(f.Controls.Find("labelMessage", True)(0).Text)
+            If TypeOf f Is FormMessage AndAlso f.Visible AndAlso Not answered.Contains(f) Then
+                answered.Add(f)
                 If f.Height > 200 Then
                     Dim keys As List(Of Control) = f.Controls.Find("PanelButton", True)(0).Controls.OfType(Of GradientFillButton).Cast(Of Control).ToList()
                     Dim key As Control = If(keys.Count = 1, keys(0), keys.First(Function(k) k.Text = answer))
@@ -292,5 +310,45 @@ Public Class ProcedureTests
         WaitFor(Function() Logged(m).Any(Function(l) l.StartsWith("O5")))
         Assert.Equal("TEST 1 OF 1", Status(fm))
         fm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MainMenuSaysWhenNoProcedureExistsImportsFromUsbAndExportsResults()
+        Dim procs As String = CStr(Setting("ProcPath"))
+        Dim away As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Directory.CreateDirectory(away)
+        Dim moved As New List(Of String)
+        Try
+            For Each f As String In Directory.GetFiles(procs, "*.4000proc")
+                File.Move(f, Path.Combine(away, Path.GetFileName(f)))
+                moved.Add(Path.GetFileName(f))
+            Next
+            Temp(CStr(Setting("usbUpdatePath")) & "\hpr usb.4000proc", TestLine(0, "1", 1, "2", 2, "1", 3, "1", 4, "5V DC", 5, "5", 8, "0.01"))
+            temps.Add(procs & "\hpr usb.4000proc")
+            Dim stored As String = Temp(CStr(Setting("DataFlashPath")) & "\[000078] hpr export.4000cal", TestLine(0, "1", 1, "2", 2, "1", 3, "1", 4, "5V DC", 5, "5", 8, "0.01"))
+            temps.Add(CStr(Setting("DataUSBPath")) & "\[000078] hpr export.4000cal")
+            Dim menu As New FormMenu(Cal, serialInput)
+            GetType(FormMenu).GetMethod("RunOnClose", NonPublic).Invoke(menu, New Object() {New voidDelegate(Sub() Return)})
+            menu.Show()
+            Keys("K48", "K48", "K4")
+            WaitFor(Function() messages.Count > 0)
+            Assert.Equal("No procedure files (.4000proc) found", messages.Last())
+            Assert.True(menu.Visible)
+            Keys("K49", "K49", "K4")
+            WaitFor(Function() messages.Count > 1)
+            Assert.True(File.Exists(procs & "\hpr usb.4000proc"))
+            Assert.Equal("Procedures imported from USB OK", messages.Last())
+            Keys("K49", "K49", "K4")
+            WaitFor(Function() messages.Last() = "Calibration files copied to USB OK")
+            Assert.Contains("Delete files after copying?", messages(2))
+            Assert.True(File.Exists(CStr(Setting("DataUSBPath")) & "\[000078] hpr export.4000cal"))
+            Assert.True(File.Exists(stored))
+            menu.Close()
+        Finally
+            For Each f As String In moved
+                File.Copy(Path.Combine(away, f), Path.Combine(procs, f), True)
+            Next
+            Directory.Delete(away, True)
+        End Try
     End Sub
 End Class
