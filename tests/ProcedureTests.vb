@@ -43,8 +43,9 @@ Public Class ProcedureTests
             Try
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If TypeOf f Is FormMessage AndAlso Not seen.Contains(f) Then
+                        Dim text As String = f.Controls.Find("labelMessage", True)(0).Text
                         seen.Add(f)
-                        messages.Add(f.Controls.Find("labelMessage", True)(0).Text)
+                        messages.Add(text)
                     End If
                 Next
             Catch
