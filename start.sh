@@ -47,7 +47,6 @@ mono "$STANDIN" "$RUN" </dev/null >>"$RUN/standin.out" 2>&1 &
 echo $! >>"$RUN/pids"
 for i in $(seq 100); do grep -qs "stand-in ready" "$RUN/standin.log" && break; sleep 0.1; done
 [ "$1" = --standin-only ] && exit 0
-: >"$RUN/LPT1:"  # the printer: print_procedure and the printer test open "LPT1:" in the working folder
 
 trap stop EXIT
 cd "$RUN" || exit 1
