@@ -83,7 +83,8 @@ Public Class FormMessage
             msgbox.Top = 200
             msgbox.Show()
             ' Show does not paint by itself, and this thread then sleeps or loops, so the form is
-            ' painted here first.
+            ' painted here first; under Mono the window is mapped only once its messages are pumped.
+            Application.DoEvents()
             msgbox.Refresh()
             If timeout_s > 2 Then
                 If Not ShowSeconds Then

@@ -19,7 +19,7 @@ Module StandIn
     Dim logLock As New Object, sendLock As New Object
     Dim com6 As FileStream
     ' Calibrator state
-    Dim outputOn, negGnd, manualCJ, powerMode, capsSim, fourWireV As Boolean
+    Dim outputOn, manualCJ, powerMode, capsSim, fourWireV As Boolean, negGnd As Boolean = True ' the program starts with the negative tied to ground
     Dim range As Integer = 1, ohmMode, tcType, adapterMode, adapterRange, vWave, iWave As Integer
     Dim value, freq, cjTemp, pwmOffset, powerCurrent, phase As Decimal, pwmLevel As Decimal = 1.5D
     Dim clockOffset As TimeSpan
@@ -185,7 +185,7 @@ Module StandIn
         Dim n As String = If(c.Length > 1, c.Substring(1), "")
         Select Case True
             Case c = "*RST"
-                outputOn = False : powerMode = False : negGnd = False : adapterMode = 0 : range = 1 : value = 0 : freq = 0
+                outputOn = False : powerMode = False : adapterMode = 0 : range = 1 : value = 0 : freq = 0
                 Return "OK"
             Case c = "*IDN?" : Return "STANDIN CALIBRATOR " & Setting("model", "4015") & " VERSION 1.0.0 SERIAL SI000001"
             Case c = "U" : Return Setting("options", New String("1"c, 28))
