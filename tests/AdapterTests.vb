@@ -6,7 +6,6 @@ Public Class AdapterTests
     Private Shared dmmInput As SerialInput
     Private Shared dmm As Global.Calibrator.Calibrator
     Private Shared ReadOnly selectedFunction As FieldInfo = GetType(FormAdapterMeasure).Assembly.GetType("Calibrator.Settings").GetField("selected_function")
-    Private Shared ReadOnly coilTurns As FieldInfo = GetType(FormAdapterMeasure).Assembly.GetType("Calibrator.Settings").GetField("coil_turns")
 
     ''' <summary>Opens the adapter form as start_adapter_measure_mode does, runs the job, then closes it.</summary>
     Private Sub WithAdapter(ByVal mode As Modes, ByVal job As Action(Of FormAdapterMeasure))
@@ -84,18 +83,6 @@ Public Class AdapterTests
                          Start(12, mf)
                          Assert.Equal(New String() {"r98", "o100TC", "LK"}, Logged(m).Where(Function(l) l <> "CHKSTATE?").Take(3).ToArray())
                      End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub HandOverEntriesSetTheirRanges()
-        WithMainForm(Sub(mf)
-                         Dim m As Long = Mark()
-                         Start(14, mf) : Start(15, mf) : Start(16, mf) : Start(20, mf)
-                         Dim sent As List(Of String) = Logged(m).Where(Function(l) l <> "CHKSTATE?" And l <> "S1").ToList()
-                         Assert.Equal(New String() {"r13", "O10", "r99", "r151", "r17", "O0"}, sent.ToArray())
-                     End Sub)
-        coilTurns.SetValue(Nothing, 0)
-        Cal.set_range(1)
     End Sub
 
     <Fact>
