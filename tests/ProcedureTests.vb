@@ -82,6 +82,7 @@ Public Class ProcedureTests
     End Function
 
     Private Function Temp(ByVal path As String, ByVal ParamArray lines() As String) As String
+        Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
         File.WriteAllText(path, String.Join(vbCrLf, lines) & vbCrLf)
         temps.Add(path)
         Return path
