@@ -28,13 +28,12 @@ Public Class AdapterTests
         If dmm Is Nothing Then Cal.reset() : dmmInput = New SerialInput : dmm = New Global.Calibrator.Calibrator(New CalibratorPort(dmmInput, "COM2")) : dmmInput.calibrator = dmm
         Dim mf As New MainForm(Cal, serialInput, dmm, dmmInput)
         ' Its timers (lock check, readback) would open the unlock screen or keep polling.
-        Dim timers = GetType(MainForm).GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Where(Function(fi) fi.FieldType Is GetType(System.Windows.Forms.Timer)).Select(Function(fi) CType(fi.GetValue(mf), System.Windows.Forms.Timer)).ToList()
         Try
-            timers.ForEach(Sub(t) t.Enabled = False)
+            StopTimers(mf)
             mf.Show()
             job(mf)
         Finally
-            timers.ForEach(Sub(t) t.Enabled = False)
+            StopTimers(mf)
             RemoveHandler serialInput.UpdateEvent, AddressOf mf.HandleSerialInputEvent
             RemoveHandler dmmInput.UpdateEvent, AddressOf mf.HandleSerialInputEvent_dmm
             mf.Dispose()

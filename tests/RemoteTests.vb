@@ -40,6 +40,7 @@ Public Class RemoteTests
         Cal.reset()
         Dim f As New MainForm(Cal, serialInput, Cal, New SerialInput)
         Try
+            StopTimers(f)
             f.Show()
             Dim remoteLabel As Control = f.Controls.Find("LabelRemote", True)(0)
             serialInput.SerialCommand("REMOTE")

@@ -66,6 +66,16 @@ Public Module Rig
         Cal.GetType().GetField("installed_options", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Cal, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Stops a form's timers. MainForm makes its timers outside its components, so they outlive
+    ''' the form and would tick (lock check, readback) into later tests.
+    ''' </summary>
+    Public Sub StopTimers(ByVal f As Form)
+        For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+            If fi.FieldType Is GetType(System.Windows.Forms.Timer) AndAlso fi.GetValue(f) IsNot Nothing Then CType(fi.GetValue(f), System.Windows.Forms.Timer).Enabled = False
+        Next
+    End Sub
+
     ''' <summary>Writes a stand-in setting (standin.&lt;name&gt;), or removes it when value is Nothing.</summary>
     Public Sub StandInSetting(ByVal name As String, ByVal value As String)
         If value Is Nothing Then File.Delete("standin." & name) Else File.WriteAllText("standin." & name, value)
