@@ -2763,6 +2763,7 @@ Public Class Calibrator
             calibratorPort.send_string("J1")
             FormMessage.ShowAutoCloseMessage(File_io.translate("Negative to GND cancelled"), 0.5, True)
         End If
+        getStatus()
     End Sub
     Public Sub send_power_current_command()
         ' With a coil, the instrument is given the current per turn, so 40 with 50 turns sends

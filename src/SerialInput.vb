@@ -261,7 +261,7 @@ Public Class SerialInput
                 Case "0" : RaiseUpdateEvent(New SerialInputEventArgs(SerialInputEventArgs.EventType.OutputOn, True)) 'output on
                 ' Output off acts directly on calibrator. Output on (key "0") only raises an event
                 ' for the listener to act on.
-                Case "16" : calibrator.turn_output_off(False) : RaiseUpdateEvent(Nothing) 'output off
+                Case "16" : calibrator.turn_output_off(False) : calibrator.getStatus() : RaiseUpdateEvent(Nothing) 'output off
                 Case "10" : RaiseUpdateEvent(New SerialInputEventArgs(SerialInputEventArgs.EventType.Highlight, Calibrator.HighlightDirection.Right))
                 Case "8" : RaiseUpdateEvent(New SerialInputEventArgs(SerialInputEventArgs.EventType.Highlight, Calibrator.HighlightDirection.Left))
                 Case "32" : RaiseUpdateEvent(New SerialInputEventArgs(SerialInputEventArgs.EventType.Menu, 0)) : Settings.enable_measure = False
