@@ -121,7 +121,7 @@ Public Class DisplayNumber
         Try
             ' Dividing by the prefix scale makes the digits read in the prefixed unit.
             Dim pre_parse As Decimal = number / Formatting.prefixScaleFactor(prefix)
-            Dim num As Decimal = CInt(Fix(pre_parse))
+            Dim num As Decimal = Fix(pre_parse)
             Dim dec As Decimal = Math.Abs(pre_parse - num)
 
             Dim sb As System.Text.StringBuilder = formatString(range)

@@ -447,6 +447,7 @@ Partial Public Class MainForm
                     If Not calibrator.Range = 149 Then
                         calibrator.set_range(149) 'voltage measurement range is 1KV fixed through the demand unit simulated feature
                     End If
+                    UpdateNumberDisplay()
                 ElseIf button = 2 Then
                     ' The message shows the displayed text at the moment of the press, while the
                     ' null is taken from insulation_voltage.
