@@ -1,0 +1,219 @@
+''' <summary>
+''' MainForm's jobs (JOBS.md §2), run as Program.Main runs the form: keys through the panel FIFO,
+''' touches as clicks on its soft keys and aux grid, child forms returning through
+''' ResumeWhenOtherFormCloses / start_function_mode.
+''' </summary>
+Public Class MainFormTests
+    Private Shared dmmInput As SerialInput
+    Private Shared dmmCal As Global.Calibrator.Calibrator
+
+    ' Opens the main form as Program.Main does, with its second (COM2) calibrator.
+    Private Shared Function Open() As MainForm
+        Dim c As Global.Calibrator.Calibrator = Cal
+        If dmmCal Is Nothing Then
+            dmmInput = New SerialInput
+            dmmCal = New Global.Calibrator.Calibrator(New CalibratorPort(dmmInput, "COM2"))
+            dmmInput.calibrator = dmmCal
+        End If
+        Dim m As Long = Mark()
+        Dim f As New MainForm(c, serialInput, dmmCal, dmmInput)
+        f.Show()
+        ' Keys wait for the lock check the form makes after 1 s, whose queries would take a key line as their reply.
+        WaitFor(Function() Logged(m).Contains("SYSTEM:UNLOCK:REMAINING"), 4000)
+        WaitFor(Function() False, 200)
+        Return f
+    End Function
+
+    Private Shared Sub Close(ByVal f As MainForm)
+        RemoveHandler serialInput.UpdateEvent, AddressOf f.HandleSerialInputEvent
+        RemoveHandler dmmInput.UpdateEvent, AddressOf f.HandleSerialInputEvent_dmm
+        For Each o As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If o IsNot f Then SetSetting("selected_function", -1) : o.Close()
+        Next
+        f.Close()
+        f.Dispose()
+    End Sub
+
+    ' Settings is Friend to the program: its shared fields are reached by name.
+    Private Shared Sub SetSetting(ByVal name As String, ByVal value As Object)
+        GetType(MainForm).Assembly.GetType("Calibrator.Settings").GetField(name).SetValue(Nothing, value)
+    End Sub
+
+    ' Runs a pending function code as the main form does when a child form closes.
+    Private Shared Sub ResumeWith(ByVal f As MainForm, ByVal code As Integer)
+        SetSetting("selected_function", code)
+        f.ResumeWhenOtherFormCloses()
+        SetSetting("selected_function", -1)
+    End Sub
+
+    ' Front-panel lines, paced as a hand would type them.
+    Private Shared Sub Keys(ByVal ParamArray lines() As String)
+        For Each l As String In lines
+            ' Rig.Panel appends, which seeks, and Mono cannot seek on the FIFO.
+            Using w As New StreamWriter(New FileStream("panel", FileMode.Open, FileAccess.Write))
+                w.Write(l & vbLf)
+            End Using
+            WaitFor(Function() False, 350)
+        Next
+    End Sub
+
+    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    ' A touch on the button showing text inside the named panel.
+    Private Shared Sub Touch(ByVal f As Form, ByVal panel As String, ByVal text As String)
+        Dim b As Control = Ctl(f, panel).Controls.Cast(Of Control)().First(Function(c) c.Text = text)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, New Object() {EventArgs.Empty})
+        WaitFor(Function() False, 300)
+    End Sub
+
+    Private Shared Function SoftKey(ByVal f As Form, ByVal i As Integer) As String
+        Return Ctl(f, "panelFunctions").Controls(i).Text
+    End Function
+
+    <Fact>
+    Public Sub TypedValueShowsDigitsRangeAndUnitAndOutOfRangeShowsMessage()
+        Dim f As MainForm = Open()
+        Try
+            Dim m As Long = Mark()
+            Keys("K27", "K21", "K35")
+            Assert.Equal("1.4", Ctl(f, "labelKeyInput").Text)
+            Keys("K47", "K4")
+            Assert.True(WaitFor(Function() Ctl(f, "labelRange").Text = "2V"), Ctl(f, "labelRange").Text)
+            Assert.Equal("1.400000V", f.TextBoxMainDigits.Text)
+            Dim sent As List(Of String) = Logged(m)
+            Assert.Equal({"r2", "O1.4"}, sent.SkipWhile(Function(l) l <> "r2").Take(2).ToArray())
+            m = Mark()
+            Keys("K37", "K20", "K20", "K20", "K47", "K4")
+            Assert.True(WaitFor(Function() Ctl(f, "LabelOutputEvent").Visible))
+            Assert.Equal("MIN/MAX RANGE", Ctl(f, "LabelOutputEvent").Text)
+            Assert.DoesNotContain(Logged(m), Function(l) l.StartsWith("O"))
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OutputOnAndStandbyShowStateAndHighVoltageWarning()
+        Dim f As MainForm = Open()
+        Try
+            Keys("K27", "K20", "K20", "K47", "K4")
+            Dim m As Long = Mark()
+            Keys("K0")
+            Assert.True(WaitFor(Function() Ctl(f, "labelOutputState").Text = "OUTPUT ON"))
+            Assert.True(Ctl(f, "pictureHV").Visible)
+            Keys("K16")
+            Assert.True(WaitFor(Function() Ctl(f, "labelOutputState").Text = "STANDBY"))
+            Assert.False(Ctl(f, "pictureHV").Visible)
+            Assert.Equal({"S0", "CHKSTATE?", "S1", "CHKSTATE?"}, Logged(m).ToArray())
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub KnobCursorRangeKeysAndAcDcKeys()
+        Dim f As MainForm = Open()
+        Try
+            Keys("K27", "K20", "K47", "K4")
+            Dim m As Long = Mark()
+            Keys("K49", "K8", "K49")
+            ' The knob steps the highlighted digit; one cursor move left makes the step ten times larger.
+            Dim v() As Decimal = Logged(m).Select(Function(l) CDec(Val(l.Substring(1)))).ToArray()
+            Assert.Equal(2, v.Length)
+            Assert.Equal((v(0) - 10D) * 10D, v(1) - v(0))
+            Assert.True(v(0) > 10D)
+            Keys("K2")
+            Assert.True(WaitFor(Function() Ctl(f, "labelRange").Text = "2V"), Ctl(f, "labelRange").Text)
+            m = Mark()
+            Keys("K18", "K13")
+            Assert.True(WaitFor(Function() f.TextBoxFreqDigits.Text = "60Hz"), f.TextBoxFreqDigits.Text)
+            Assert.Contains("F60", Logged(m))
+            Keys("K14")
+            Assert.True(WaitFor(Function() Ctl(f, "labelFreqDigits").Text = "DC"), Ctl(f, "labelFreqDigits").Text)
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HomeKeysPolarityRangeHoldAndNegativeToGround()
+        Dim f As MainForm = Open()
+        Try
+            Keys("K27", "K20", "K47", "K4")
+            Dim grounded As Boolean = Ctl(f, "LabelLowGND").Visible
+            Dim m As Long = Mark()
+            Keys("K32")
+            Assert.Equal("-10.00000V", f.TextBoxMainDigits.Text)
+            Keys("K33")
+            Assert.True(WaitFor(Function() Ctl(f, "LabelRangeHold").Visible))
+            Keys("K26")
+            Assert.True(WaitFor(Function() Ctl(f, "LabelLowGND").Visible <> grounded))
+            Keys("K33", "K26")
+            Assert.True(WaitFor(Function() Ctl(f, "LabelLowGND").Visible = grounded AndAlso Not Ctl(f, "LabelRangeHold").Visible))
+            Assert.Equal({"O-10", If(grounded, "J1", "J0"), If(grounded, "J0", "J1")}, Logged(m).Where(Function(l) l <> "CHKSTATE?").ToArray())
+            Keys("K32")
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ResistanceCapacitanceInductanceAndPrtModesWithTheAuxGrid()
+        Dim f As MainForm = Open()
+        Try
+            Keys("K27", "K20", "K20", "K31", "K4")
+            Assert.True(WaitFor(Function() SoftKey(f, 2) = "Simulated"))
+            Dim m As Long = Mark()
+            Touch(f, "panelAux", "1kΩ")
+            Keys("K26")
+            Assert.True(WaitFor(Function() f.TextBoxMainDigits.Text.EndsWith("kΩa")), f.TextBoxMainDigits.Text)
+            Assert.Equal({"I0", "r46", "Y", "I2", "I2", "r168", "O7"}, Logged(m).Take(7).ToArray())
+            Keys("K32", "K27", "K150", "K23", "K4")
+            Assert.True(WaitFor(Function() Ctl(f, "Labelmode").Text.Trim() = "PASSIVE MODE"), Ctl(f, "Labelmode").Text)
+            m = Mark()
+            Keys("K33")
+            Assert.Contains("r193", Logged(m))
+            Keys("K27", "K30", "K151", "K4")
+            m = Mark()
+            Keys("K32")
+            Assert.Equal("r77", Logged(m).First())
+            Cal.set_range(87) ' FormFunction's simulated PRT entry
+            GetType(Global.Calibrator.Calibrator).GetMethod("setPRTMode", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Cal, New Object() {Global.Calibrator.Calibrator.PRTMode.Simulated})
+            ResumeWith(f, -1)
+            m = Mark()
+            Touch(f, "panelAux", "500Ω")
+            Assert.Equal("PRTRZERO500", Logged(m).First())
+            Assert.True(WaitFor(Function() Ctl(f, "Labelmode").Text.Trim().EndsWith("Ro = 500Ω")), Ctl(f, "Labelmode").Text)
+            Keys("K32")
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FrequencyRpmAndCoilPresets()
+        Dim f As MainForm = Open()
+        Try
+            ResumeWith(f, 5)
+            Dim m As Long = Mark()
+            Keys("K33", "K32")
+            Assert.Equal({"O10000000", "O1000"}, Logged(m).ToArray())
+            Assert.Equal("1.000kHz", f.TextBoxMainDigits.Text)
+            ResumeWith(f, 15)
+            Keys("K33")
+            Assert.Equal("01000", f.TextBoxMainDigits.Text)
+            m = Mark()
+            ResumeWith(f, 14)
+            Assert.Contains("O200", Logged(m))
+            m = Mark()
+            Keys("K33")
+            Assert.Equal({"S1", "r15", "O1.0000000"}, Logged(m).ToArray())
+            Assert.True(WaitFor(Function() Ctl(f, "Labelmode").Text.Trim() = "10 Turn coil selected"), Ctl(f, "Labelmode").Text)
+        Finally
+            SetSetting("coil_turns", 0)
+            Close(f)
+        End Try
+    End Sub
+End Class
