@@ -216,4 +216,162 @@ Public Class MainFormTests
             Close(f)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ThermocoupleTypeManualAndAutoColdJunction()
+        Dim f As MainForm = Open()
+        Try
+            Dim m As Long = Mark()
+            ResumeWith(f, 12)
+            Assert.Equal({"r98", "o100TC"}, Logged(m).Where(Function(l) l.StartsWith("r") Or l.StartsWith("o")).ToArray())
+            m = Mark()
+            Touch(f, "panelAux", "J")
+            Assert.Equal("LJ", Logged(m).First())
+            Assert.True(WaitFor(Function() Ctl(f, "label_tc").Text = "TYPE J"), Ctl(f, "label_tc").Text)
+            Keys("K33", "K34")
+            Assert.True(WaitFor(Function() SoftKey(f, 0) = "Auto CJ"))
+            Keys("K33", "K28", "K29", "K21", "K36", "K4")
+            Assert.True(Ctl(f, "PanelMCJ").Visible)
+            Assert.Equal("23.5", Ctl(f, "LabelMCJ").Text)
+            Keys("K25")
+            Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+23.5°C"), Ctl(f, "label_cj").Text)
+            Keys("K32")
+            Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+22.1°C", 4000), Ctl(f, "label_cj").Text)
+            Assert.Equal({"KT23.5", "K1", "v"}, Logged(m).Where(Function(l) l.StartsWith("K") Or l = "v").Distinct().ToArray())
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SpecificationLineFromTheShippedFileAndWarmUpBanner()
+        Dim f As MainForm = Open()
+        Try
+            ' As Program.Main loads it for a 4010.
+            SetSetting("SpecificationFilePath", "\NANDFlash\4010_Specification.4000spec")
+            GetType(MainForm).Assembly.GetType("Calibrator.Specifications").GetMethod("LoadSpecifications").Invoke(Nothing, Nothing)
+            SetSetting("specificationsLoaded", True)
+            SetSetting("turnontime", Now)
+            Keys("K27", "K20", "K47", "K4")
+            Assert.True(WaitFor(Function() Ctl(f, "TextBoxSpec").Text.StartsWith("Unit in Warmup Period : 30 minutes")), Ctl(f, "TextBoxSpec").Text)
+            SetSetting("showSpecificationDuringWarmup", True)
+            f.UpdateNumberDisplay()
+            Assert.Equal("Specification : ± 0.00060V : Unit in Warmup Period", Ctl(f, "TextBoxSpec").Text)
+            SetSetting("turnontime", Now.AddMinutes(-31))
+            Keys("K27", "K30", "K39", "K4")
+            Assert.True(WaitFor(Function() Ctl(f, "TextBoxSpec").Text = "Specification : ± 0.000400mA"), Ctl(f, "TextBoxSpec").Text)
+        Finally
+            SetSetting("showSpecificationDuringWarmup", False)
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FaultLinesShowTheirReport()
+        Dim f As MainForm = Open()
+        Try
+            Keys("*13")
+            Assert.True(WaitFor(Function() Ctl(f, "LabelOutputEvent").Text = "OVER COMPLIANCE"), Ctl(f, "LabelOutputEvent").Text)
+            Assert.True(Ctl(f, "pictureOutputError").Visible)
+            Keys("*11")
+            Assert.True(WaitFor(Function() Ctl(f, "LabelOutputEvent").Text = "OVER TEMPERATURE"), Ctl(f, "LabelOutputEvent").Text)
+        Finally
+            Keys("*0")
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WorkstationContinuityInsulationAndMeasurementWithNull()
+        Dim f As MainForm = Open()
+        Try
+            ' Each page as FormFunction's workstation entries leave it.
+            Cal.setWorkstationMode(True, 145) : Cal.set_range(145) : ResumeWith(f, -1)
+            Dim m As Long = Mark()
+            Touch(f, "panelAux", "10Ω")
+            Assert.Equal("O10", Logged(m).First())
+            StandInSetting("v", "1000000")
+            Cal.setWorkstationMode(True, 148) : Cal.set_range(148) : ResumeWith(f, -1)
+            Assert.True(WaitFor(Function() f.TextBoxMainDigits.Text = "03.413mA", 4000), f.TextBoxMainDigits.Text)
+            Cal.setWorkstationMode(True, 146) : Cal.set_range(146) : ResumeWith(f, -1)
+            Touch(f, "panelAux", "10MΩ")
+            Keys("K33")
+            Assert.True(WaitFor(Function() Ctl(f, "panelAux").Controls.Cast(Of Control)().Any(Function(c) c.Text = "500V")))
+            m = Mark()
+            Touch(f, "panelAux", "500V")
+            Assert.Equal({"p18874368", "p1048687"}, Logged(m).Take(2).ToArray())
+            StandInSetting("v", "500000")
+            Cal.setWorkstationMode(True, 148) : Cal.workstationVoltageRange = Global.Calibrator.Calibrator.workstationVoltMeasureRange.VMeas_30V : Cal.set_range(147) : ResumeWith(f, -1)
+            Touch(f, "panelAux", "1V")
+            Assert.True(WaitFor(Function() f.TextBoxMainDigits.Text = "0.05500V", 4000), f.TextBoxMainDigits.Text)
+            Keys("K32")
+            Assert.True(WaitFor(Function() f.TextBoxMainDigits.Text = "0.00000V", 5000), f.TextBoxMainDigits.Text)
+        Finally
+            StandInSetting("v", Nothing)
+            Cal.setWorkstationMode(False)
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MainMenuFunctionMenuAndHelpOpenAndComeBack()
+        Dim f As MainForm = Open()
+        Try
+            Keys("K27", "K47", "K4")
+            For Each key_form As String() In {New String() {"K25", "FormMenu"}, New String() {"K34", "FormFunction"}}
+                Keys(key_form(0))
+                Dim child As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(o) o.GetType().Name = key_form(1))
+                Assert.NotNull(child)
+                SetSetting("selected_function", -1)
+                child.Close()
+                Keys("K27")
+                Assert.Equal("1", Ctl(f, "labelKeyInput").Text)
+                Keys("K11")
+            Next
+            Touch(f, "PanelStatus", "Help")
+            Dim help As FormHelp = Application.OpenForms.OfType(Of FormHelp)().Single()
+            Assert.Equal("Voltage Connection Diagram", help.Controls.OfType(Of Label)().First().Text)
+            Assert.NotNull(help.Controls.OfType(Of PictureBox)().First().Image)
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemoteAndLocalLinesSwitchTheRemotePage()
+        Dim f As MainForm = Open()
+        Try
+            Keys("K27", "K47", "K4", "REMOTE")
+            Assert.True(WaitFor(Function() SoftKey(f, 4) = "Local"))
+            Assert.True(Ctl(f, "LabelRemote").Visible)
+            Keys("LOCAL")
+            Assert.True(WaitFor(Function() SoftKey(f, 0) = "± Polarity"))
+            Keys("REMOTE", "K34")
+            Assert.True(WaitFor(Function() SoftKey(f, 0) = "± Polarity"))
+            Assert.False(Cal.remoteMode)
+        Finally
+            Close(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CoilTakesUpTo30AmpsPerTurnAndInductanceStepsStopAtTheEnd()
+        Dim f As MainForm = Open()
+        Try
+            ResumeWith(f, 14)
+            Keys("K37", "K20", "K39", "K4")
+            Dim m As Long = Mark()
+            Keys("K32")
+            Assert.Equal({"S1", "r16", "O30.000000"}, Logged(m).ToArray())
+            Assert.Equal(2, CInt(GetType(MainForm).Assembly.GetType("Calibrator.Settings").GetField("coil_turns").GetValue(Nothing)))
+            Keys("K27", "K20", "K151", "K4")
+            m = Mark()
+            Keys("K32")
+            Assert.Empty(Logged(m))
+            Assert.Equal("10H", Ctl(f, "labelRange").Text)
+        Finally
+            SetSetting("coil_turns", 0)
+            Close(f)
+        End Try
+    End Sub
 End Class
