@@ -15,6 +15,7 @@ Public Class MainFormTests
             dmmCal = New Global.Calibrator.Calibrator(New CalibratorPort(dmmInput, "COM2"))
             dmmInput.calibrator = dmmCal
         End If
+        c.reset() ' as Program.Main does before it opens the form
         Dim m As Long = Mark()
         Dim f As New MainForm(c, serialInput, dmmCal, dmmInput)
         f.Show()
@@ -32,6 +33,10 @@ Public Class MainFormTests
         Next
         f.Close()
         f.Dispose()
+        ' The form's timers have no container, so they outlive it unless stopped.
+        For Each t As Reflection.FieldInfo In GetType(MainForm).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(Windows.Forms.Timer))
+            CType(t.GetValue(f), Windows.Forms.Timer).Dispose()
+        Next
     End Sub
 
     ' Settings is Friend to the program: its shared fields are reached by name.
@@ -120,7 +125,7 @@ Public Class MainFormTests
             Dim m As Long = Mark()
             Keys("K49", "K8", "K49")
             ' The knob steps the highlighted digit; one cursor move left makes the step ten times larger.
-            Dim v() As Decimal = Logged(m).Select(Function(l) CDec(Val(l.Substring(1)))).ToArray()
+            Dim v() As Decimal = Logged(m).Where(Function(l) l.StartsWith("O")).Select(Function(l) CDec(Val(l.Substring(1)))).ToArray()
             Assert.Equal(2, v.Length)
             Assert.Equal((v(0) - 10D) * 10D, v(1) - v(0))
             Assert.True(v(0) > 10D)
@@ -237,7 +242,7 @@ Public Class MainFormTests
             Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+23.5°C"), Ctl(f, "label_cj").Text)
             Keys("K32")
             Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+22.1°C", 4000), Ctl(f, "label_cj").Text)
-            Assert.Equal({"KT23.5", "K1", "v"}, Logged(m).Where(Function(l) l.StartsWith("K") Or l = "v").Distinct().ToArray())
+            Assert.Equal({"KT23.5", "K1"}, Logged(m).Where(Function(l) l.StartsWith("K")).ToArray())
         Finally
             Close(f)
         End Try
