@@ -257,6 +257,7 @@ Partial Public Class MainForm
             calibrator.set_range(98)
             FormMessage.ShowAutoCloseMessage(File_io.translate("Setting Thermocouple Source") & "...", 2, True, False)
             calibrator.setValue("100", True, False)
+            UpdateNumberDisplay()
             MenuAuxButton(1)
         ElseIf Settings.selected_function = 13 Then  ' Thermocouple measurement
             calibrator.set_range(134)

@@ -228,7 +228,7 @@ Public Class MainFormTests
         Try
             Dim m As Long = Mark()
             ResumeWith(f, 12)
-            Assert.Equal({"r98", "o100TC"}, Logged(m).Where(Function(l) l.StartsWith("r") Or l.StartsWith("o")).ToArray())
+            Assert.Equal({"r98", "o100TC", "LK"}, Logged(m).Where(Function(l) l.StartsWith("r") Or l.StartsWith("o") Or l.StartsWith("L")).ToArray())
             m = Mark()
             Touch(f, "panelAux", "J")
             Assert.Equal("LJ", Logged(m).First())
