@@ -33,6 +33,8 @@ Public Class MainFormTests
         Next
         f.Close()
         f.Dispose()
+        ' The option reply the form's entries cached is dropped, so the next user reads it afresh.
+        GetType(Global.Calibrator.Calibrator).GetField("installed_options", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Cal, Nothing)
         ' The form's timers have no container, so they outlive it unless stopped.
         For Each t As Reflection.FieldInfo In GetType(MainForm).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(Windows.Forms.Timer))
             CType(t.GetValue(f), Windows.Forms.Timer).Dispose()
