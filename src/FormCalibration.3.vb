@@ -85,13 +85,7 @@ Partial Class FormCalibration
             InitialiseMenu()
             InitialiseHelpButton()
 
-            ' a touch on a function label acts on the menu panel beneath it
-            For Each c As Control In PanelWizardMenu.Controls
-                If c.Name.StartsWith("LabelWizMenu") Then
-                    AddHandler c.MouseMove, Sub(s, a) PanelWizardMenu_MouseMove(s, New MouseEventArgs(a.Button, a.Clicks, a.X + s.Left, a.Y + s.Top, a.Delta))
-                    AddHandler c.Click, AddressOf PanelWizardMenu_Click
-                End If
-            Next
+            PassTouches(PanelWizardMenu.Controls.Cast(Of Control)().Where(Function(c) c.Name.StartsWith("LabelWizMenu")), AddressOf PanelWizardMenu_MouseMove, AddressOf PanelWizardMenu_Click)
             SetFunctionPage(FunctionPages.Page1)
 
             ' display password menu if stored password is different from fixed passcode

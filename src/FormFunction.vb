@@ -29,13 +29,7 @@ Public Class FormFunction
         listenToSerialInput = True
 
         LabelDial.Visible = debug_mode
-        ' The device passes touches on the entry labels to the panel; the desktop gives them to the labels.
-        For Each x As Control In panelFunctions.Controls
-            If x.Name Like "Label#*" Then
-                AddHandler x.MouseMove, Sub(s, a) panelFunctions_MouseMove(s, New MouseEventArgs(a.Button, a.Clicks, a.X + s.Left, a.Y + s.Top, a.Delta))
-                AddHandler x.Click, AddressOf panelFunctions_Click
-            End If
-        Next
+        PassTouches(panelFunctions.Controls.Cast(Of Control)().Where(Function(x) x.Name Like "Label#*"), AddressOf panelFunctions_MouseMove, AddressOf panelFunctions_Click)
 
         ' Initialise Menu
         Call InitialiseMenu()

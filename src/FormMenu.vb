@@ -13,11 +13,7 @@ Public Class FormMenu
     Public Sub New(ByVal calibrator As Calibrator, ByVal serialInput As SerialInput)
         ' This call is required by the Windows Form Designer.
         Call InitializeComponent()
-        ' Labels take the touch here, so it is passed on to the panel beneath as on the device.
-        For Each lbl As Label In {Label1, Label2, Label3, Label4, Label5, Label6, Label7, Label8, Label9, Label10, Label11}
-            AddHandler lbl.MouseMove, Sub(s, a) panelFunctions_MouseMove(s, New MouseEventArgs(a.Button, a.Clicks, a.X + CType(s, Control).Left, a.Y + CType(s, Control).Top, a.Delta))
-            AddHandler lbl.Click, AddressOf panelFunctions_Click
-        Next
+        PassTouches({Label1, Label2, Label3, Label4, Label5, Label6, Label7, Label8, Label9, Label10, Label11}, AddressOf panelFunctions_MouseMove, AddressOf panelFunctions_Click)
 
         Me.DialogResult = Windows.Forms.DialogResult.No
 

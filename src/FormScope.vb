@@ -90,13 +90,7 @@ Public Class FormScope
         controlWithFocus = labelMainDigits
         AddHandler serialInput.UpdateEvent, AddressOf HandleSerialInputEvent
         listenToSerialInput = True
-        ' The device passes touches on the entry labels to the panel; the desktop gives them to the labels.
-        For Each x As Control In panelFunctions.Controls
-            If x.Name Like "Label#*" Then
-                AddHandler x.MouseMove, Sub(s, a) panelFunctions_MouseMove(s, New MouseEventArgs(a.Button, a.Clicks, a.X + s.Left, a.Y + s.Top, a.Delta))
-                AddHandler x.Click, AddressOf panelFunctions_Click
-            End If
-        Next
+        PassTouches(panelFunctions.Controls.Cast(Of Control)().Where(Function(x) x.Name Like "Label#*"), AddressOf panelFunctions_MouseMove, AddressOf panelFunctions_Click)
 
         ' The other button panels and the debug panel copy this location and size, so it must be
         ' set first.
