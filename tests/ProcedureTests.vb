@@ -292,7 +292,7 @@ Public Class ProcedureTests
             Send("K34")
             WaitFor(Function() Not fm.Visible)
             Assert.Equal(52, CInt(Setting("selected_function")))
-            Assert.Equal(New String() {"J0", "*RST"}, Logged(m).Take(2).ToArray())
+            Assert.Equal(New String() {"J0", "CHKSTATE?", "*RST"}, Logged(m).Take(3).ToArray())
         Finally
             If kept Is Nothing Then File.Delete(number) Else File.WriteAllText(number, kept)
         End Try
