@@ -30,7 +30,9 @@ mkdir -p "$BUILD"
 lib "$BUILD/libcoredll.so" "$ROOT/stubs/coredll.c"
 lib "$BUILD/ptyshim.so" "$ROOT/stubs/ptyshim.c"
 
-mkdir -p /NANDFlash/Settings /USBDisk
+# The USB drive and the network update share (Settings.networkUpdatePath under MONO_IOMAP) are
+# folders on this machine.
+mkdir -p /NANDFlash/Settings /USBDisk /updates.example/c/SoftwareDev/Calibrator/Calibrator/bin/Release
 [ -d "$ROOT/data/NANDFlash" ] && cp -rn "$ROOT/data/NANDFlash/." /NANDFlash/ 2>/dev/null
 [ -s /NANDFlash/Settings/signal_generator_address.dat ] || echo 127.0.0.1 >/NANDFlash/Settings/signal_generator_address.dat
 
