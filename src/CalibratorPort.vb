@@ -75,11 +75,17 @@ Public Class CalibratorPort
 
     Private Sub read_waiting_lines()
         Do
-            If Not read_lock AndAlso port.BytesToRead > 0 Then
-                port_DataReceived(port, Nothing)
-            Else
+            Try
+                If Not read_lock AndAlso port.BytesToRead > 0 Then
+                    port_DataReceived(port, Nothing)
+                Else
+                    System.Threading.Thread.Sleep(20)
+                End If
+            Catch ex As System.IO.IOException
+                ' Mono reports a query that took the waiting bytes first as "Resource temporarily
+                ' unavailable", where Windows times out.
                 System.Threading.Thread.Sleep(20)
-            End If
+            End Try
         Loop
     End Sub
 
