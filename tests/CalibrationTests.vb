@@ -5,7 +5,6 @@ Public Class CalibrationTests
     Implements IDisposable
 
     Private form As FormCalibration
-    Private Shared ReadOnly settingsType As Type = GetType(FormCalibration).Assembly.GetType("Calibrator.Settings")
     Private closed As Boolean
 
     ''' <summary>New FormCalibration(calibrator, serialInput), RunOnClose, Show: its constructor and RunOnClose are Friend.</summary>
@@ -13,22 +12,12 @@ Public Class CalibrationTests
         Setting("Stored_Passcode") = If(passcodeKnown, Setting("System_Passcode"), 0L)
         Cal.set_range(1)
         form = CType(Activator.CreateInstance(GetType(FormCalibration), BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Object() {Cal, serialInput}, Nothing), FormCalibration)
-        GetType(FormCalibration).GetMethod("RunOnClose", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, New Object() {New voidDelegate(Sub() closed = True)})
+        Callback(form, "RunOnClose", Sub() closed = True)
         Cursor.Position = New Drawing.Point(1023, 767)    ' no hover over the touch list
         form.Show()
         Application.DoEvents()
         Return form
     End Function
-
-    ' A Settings field (the class is Friend).
-    Private Shared Property Setting(ByVal name As String) As Object
-        Get
-            Return settingsType.GetField(name).GetValue(Nothing)
-        End Get
-        Set(ByVal value As Object)
-            settingsType.GetField(name).SetValue(Nothing, value)
-        End Set
-    End Property
 
     Private Function Ctl(ByVal name As String) As Control
         Return form.Controls.Find(name, True)(0)
@@ -38,11 +27,7 @@ Public Class CalibrationTests
     Private Sub Keys(ParamArray ByVal codes As String())
         For Each k As String In codes
             Dim m As Long = Mark()
-            ' Rig.Panel appends (seeks), which Mono refuses on a FIFO.
-            Using fifo As New FileStream("panel", FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
-                Dim b As Byte() = Text.Encoding.ASCII.GetBytes(k & vbLf)
-                fifo.Write(b, 0, b.Length)
-            End Using
+            Panel(k)
             WaitFor(Function() Logged(m, "COM6 >").Contains(k), 3000)
             WaitFor(Function() False, 250)
         Next

@@ -29,44 +29,32 @@ Public Class MainFormTests
         RemoveHandler serialInput.UpdateEvent, AddressOf f.HandleSerialInputEvent
         RemoveHandler dmmInput.UpdateEvent, AddressOf f.HandleSerialInputEvent_dmm
         For Each o As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If o IsNot f Then SetSetting("selected_function", -1) : o.Close()
+            If o IsNot f Then Setting("selected_function") = -1 : o.Close()
         Next
         f.Close()
         f.Dispose()
         ' The option reply the form's entries cached is dropped, so the next user reads it afresh.
-        GetType(Global.Calibrator.Calibrator).GetField("installed_options", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Cal, Nothing)
+        ForgetOptions()
         ' The form's timers have no container, so they outlive it unless stopped.
         For Each t As Reflection.FieldInfo In GetType(MainForm).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(Windows.Forms.Timer))
             CType(t.GetValue(f), Windows.Forms.Timer).Dispose()
         Next
     End Sub
 
-    ' Settings is Friend to the program: its shared fields are reached by name.
-    Private Shared Sub SetSetting(ByVal name As String, ByVal value As Object)
-        GetType(MainForm).Assembly.GetType("Calibrator.Settings").GetField(name).SetValue(Nothing, value)
-    End Sub
-
     ' Runs a pending function code as the main form does when a child form closes.
     Private Shared Sub ResumeWith(ByVal f As MainForm, ByVal code As Integer)
-        SetSetting("selected_function", code)
+        Setting("selected_function") = code
         f.ResumeWhenOtherFormCloses()
-        SetSetting("selected_function", -1)
+        Setting("selected_function") = -1
     End Sub
 
     ' Front-panel lines, paced as a hand would type them.
     Private Shared Sub Keys(ByVal ParamArray lines() As String)
         For Each l As String In lines
-            ' Rig.Panel appends, which seeks, and Mono cannot seek on the FIFO.
-            Using w As New StreamWriter(New FileStream("panel", FileMode.Open, FileAccess.Write))
-                w.Write(l & vbLf)
-            End Using
+            Panel(l)
             WaitFor(Function() False, 350)
         Next
     End Sub
-
-    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
 
     ' A touch on the button showing text inside the named panel.
     Private Shared Sub Touch(ByVal f As Form, ByVal panel As String, ByVal text As String)
@@ -219,7 +207,7 @@ Public Class MainFormTests
             Assert.Equal({"S1", "r15", "O1.0000000"}, Logged(m).ToArray())
             Assert.True(WaitFor(Function() Ctl(f, "Labelmode").Text.Trim() = "10 Turn coil selected"), Ctl(f, "Labelmode").Text)
         Finally
-            SetSetting("coil_turns", 0)
+            Setting("coil_turns") = 0
             Close(f)
         End Try
     End Sub
@@ -255,20 +243,20 @@ Public Class MainFormTests
         Dim f As MainForm = Open()
         Try
             ' As Program.Main loads it for a 4010.
-            SetSetting("SpecificationFilePath", "\NANDFlash\4010_Specification.4000spec")
+            Setting("SpecificationFilePath") = "\NANDFlash\4010_Specification.4000spec"
             GetType(MainForm).Assembly.GetType("Calibrator.Specifications").GetMethod("LoadSpecifications").Invoke(Nothing, Nothing)
-            SetSetting("specificationsLoaded", True)
-            SetSetting("turnontime", Now)
+            Setting("specificationsLoaded") = True
+            Setting("turnontime") = Now
             Keys("K27", "K20", "K47", "K4")
             Assert.True(WaitFor(Function() Ctl(f, "TextBoxSpec").Text.StartsWith("Unit in Warmup Period : 30 minutes")), Ctl(f, "TextBoxSpec").Text)
-            SetSetting("showSpecificationDuringWarmup", True)
+            Setting("showSpecificationDuringWarmup") = True
             f.UpdateNumberDisplay()
             Assert.Equal("Specification : ± 0.00060V : Unit in Warmup Period", Ctl(f, "TextBoxSpec").Text)
-            SetSetting("turnontime", Now.AddMinutes(-31))
+            Setting("turnontime") = Now.AddMinutes(-31)
             Keys("K27", "K30", "K39", "K4")
             Assert.True(WaitFor(Function() Ctl(f, "TextBoxSpec").Text = "Specification : ± 0.000400mA"), Ctl(f, "TextBoxSpec").Text)
         Finally
-            SetSetting("showSpecificationDuringWarmup", False)
+            Setting("showSpecificationDuringWarmup") = False
             Close(f)
         End Try
     End Sub
@@ -329,7 +317,7 @@ Public Class MainFormTests
                 Keys(key_form(0))
                 Dim child As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(o) o.GetType().Name = key_form(1))
                 Assert.NotNull(child)
-                SetSetting("selected_function", -1)
+                Setting("selected_function") = -1
                 child.Close()
                 Keys("K27")
                 Assert.Equal("1", Ctl(f, "labelKeyInput").Text)
@@ -370,14 +358,14 @@ Public Class MainFormTests
             Dim m As Long = Mark()
             Keys("K32")
             Assert.Equal({"S1", "r16", "O30.000000"}, Logged(m).ToArray())
-            Assert.Equal(2, CInt(GetType(MainForm).Assembly.GetType("Calibrator.Settings").GetField("coil_turns").GetValue(Nothing)))
+            Assert.Equal(2, CInt(Setting("coil_turns")))
             Keys("K27", "K20", "K151", "K4")
             m = Mark()
             Keys("K32")
             Assert.Empty(Logged(m))
             Assert.Equal("10H", Ctl(f, "labelRange").Text)
         Finally
-            SetSetting("coil_turns", 0)
+            Setting("coil_turns") = 0
             Close(f)
         End Try
     End Sub

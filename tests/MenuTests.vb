@@ -27,21 +27,13 @@ Public Class MenuTests
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
-        SetS("selected_function", -1)
+        Rig.Setting("selected_function") = -1
     End Sub
 
-    ' Settings and File_io are Friend in the program.
+    ' File_io is Friend in the program (Settings too: see Rig.Setting).
     Private Shared Function [Shared](ByVal name As String) As Type
         Return GetType(FormMenu).Assembly.GetType("Calibrator." & name)
     End Function
-
-    Private Shared Function S(ByVal name As String) As Object
-        Return [Shared]("Settings").GetField(name).GetValue(Nothing)
-    End Function
-
-    Private Shared Sub SetS(ByVal name As String, ByVal value As Object)
-        [Shared]("Settings").GetField(name).SetValue(Nothing, value)
-    End Sub
 
     ' As MainForm.start_settings_mode: create, set the close callbacks, Show.
     Private Function OpenMenu() As FormMenu
@@ -53,29 +45,13 @@ Public Class MenuTests
         Return f
     End Function
 
-    Private Sub Callback(ByVal f As Object, ByVal name As String, ByVal d As voidDelegate)
-        f.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {d})
-    End Sub
-
-    Private Function Ctl(ByVal f As Form, ByVal name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
-
     ' Front-panel lines: K codes as they are, digits typed on the keypad.
     Private Sub Keys(ByVal ParamArray lines() As String)
         Dim codes As String() = {"K20", "K27", "K28", "K29", "K35", "K36", "K37", "K43", "K44", "K45"}
         For Each l As String In lines
-            If l.StartsWith("K") Then Send(l) Else For Each c As Char In l : Send(codes(AscW(c) - 48)) : Next
+            If l.StartsWith("K") Then Panel(l) Else For Each c As Char In l : Panel(codes(AscW(c) - 48)) : Next
             WaitFor(Function() False, 150 * If(l.StartsWith("K"), 1, l.Length))
         Next
-    End Sub
-
-    ' As Rig.Panel, sharing the FIFO with the stand-in that holds it open.
-    Private Sub Send(ByVal line As String)
-        Using w As New FileStream("panel", FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
-            Dim b As Byte() = Text.Encoding.ASCII.GetBytes(line & vbLf)
-            w.Write(b, 0, b.Length)
-        End Using
     End Sub
 
     ' The knob moves down to item n of a fresh page, then Select.
@@ -84,6 +60,7 @@ Public Class MenuTests
         Keys("K25")
     End Sub
 
+    ' A setting as FormMenu saved it, in its .dat file (Rig.Setting reads the program's Settings field).
     Private Function Setting(ByVal name As String) As String
         Dim p As String = NAND & "/Settings/" & name & ".dat"
         Return If(File.Exists(p), File.ReadAllText(p), Nothing)
@@ -91,10 +68,10 @@ Public Class MenuTests
 
     <Fact>
     Public Sub PasscodeOpensConfigurationAndAWrongOneIsRefused()
-        Dim saved As Long = S("Stored_Passcode")
+        Dim saved As Long = Rig.Setting("Stored_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             Keys("K32", "9999", "K4")
             Assert.True(WaitFor(Function() Not Ctl(f, "PanelInput").Visible))
             Assert.Equal("Main Menu", Ctl(f, "labelHeading").Text)
@@ -102,28 +79,28 @@ Public Class MenuTests
             Assert.Equal("****", Ctl(f, "LabelInputMask").Text)
             Keys("K4")
             Assert.True(WaitFor(Function() Ctl(f, "labelHeading").Text = "Configuration Menu (1 of 2)"))
-            Assert.Equal(S("System_Passcode"), S("Stored_Passcode"))
+            Assert.Equal(Rig.Setting("System_Passcode"), Rig.Setting("Stored_Passcode"))
         Finally
-            SetS("Stored_Passcode", saved)
+            Rig.Setting("Stored_Passcode") = saved
             f.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub NewPasscodeAndTestReportNumberAreSaved()
-        Dim saved As Long = S("System_Passcode")
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Dim saved As Long = Rig.Setting("System_Passcode")
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
             Keys("K32") : Item(2) : Keys("4321", "K4")
             Assert.True(WaitFor(Function() Setting("setting_password") = "4321"))
-            Assert.Equal(4321L, S("System_Passcode"))
+            Assert.Equal(4321L, Rig.Setting("System_Passcode"))
             Assert.True(WaitFor(Function() boxes.Count > 0))
             Assert.Contains("4321", boxes(0))
             Keys("K49", "K25", "250", "K4")
             Assert.True(WaitFor(Function() Setting("setting_testnumber") = "250"))
         Finally
-            SetS("System_Passcode", saved) : SetS("Stored_Passcode", 0L)
+            Rig.Setting("System_Passcode") = saved : Rig.Setting("Stored_Passcode") = 0L
             File.Delete(NAND & "/Settings/setting_password.dat")
             f.Close()
         End Try
@@ -131,7 +108,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ViewConfigurationByTouchShowsIdentityLockAndOptions()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
             Keys("K32")
@@ -144,14 +121,14 @@ Public Class MenuTests
             Assert.Contains("Lock Status = Evaluation : 30 Days Remaining", boxes(0))
             Assert.Contains("PWRDDS, SCP6400, Simulated Resistance, PRT, Capacitance, Inductance", boxes(0))
         Finally
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             f.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub LanguageFromTheListIsSavedAndLoaded()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
             Keys("K32") : Item(4)
@@ -161,7 +138,7 @@ Public Class MenuTests
             Assert.True(WaitFor(Function() Setting("setting_language") = "deutsch"))
             Assert.Equal("Hauptmenü", [Shared]("File_io").GetMethod("translate").Invoke(Nothing, New Object() {"Main Menu"}))
         Finally
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             File.Delete(NAND & "/Settings/setting_language.dat")
             [Shared]("File_io").GetMethod("LoadTranslationData").Invoke(Nothing, Nothing)
             f.Close()
@@ -170,7 +147,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub BackupRestoreAndExportOfCalibrationFiles()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Directory.CreateDirectory(NAND & "/CalBackup") : Directory.CreateDirectory(NAND & "/Data")
         File.WriteAllText(NAND & "/CalBackup/Backup-Test.4000bak", "1,111,222" & vbCrLf & "2,333" & vbCrLf)
         File.WriteAllText(NAND & "/Data/Test.4000cal", "x")
@@ -202,7 +179,7 @@ Public Class MenuTests
             Keys("K49", "K25")
             Assert.True(WaitFor(Function() File.Exists(USB & "/Backup-Test.4000bak"), 10000))
         Finally
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             File.Delete(NAND & "/CalBackup/Backup-Test.4000bak") : File.Delete(NAND & "/Data/Test.4000cal")
             f.Close()
         End Try
@@ -210,7 +187,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub MeterAndCalibratorGpibAddresses()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
             Keys("K32") : Item(7) : Item(2) : Keys("12", "K4")
@@ -223,7 +200,7 @@ Public Class MenuTests
             Assert.True(WaitFor(Function() Setting("calibrator_gpib_address") = "15"))
             Assert.Equal(New String() {"REPLY:LGPIB 15"}, Logged(m).Where(Function(l) l.StartsWith("REPLY:LGPIB")).ToArray())
         Finally
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             File.Delete(NAND & "/Settings/calibrator_gpib_address.dat")
             f.Close()
         End Try
@@ -231,24 +208,24 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ListSettingsSendAndSave()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
             Dim m As Long = Mark()
             Keys("K32") : Item(10) : Keys("K49", "K4")
             Keys("K26", "K32") : Item(11) : Keys("K49", "K4")
             Assert.True(WaitFor(Function() Setting("specificiation_display_mode") = "1"))
-            Assert.Equal(1, S("specificationDisplayMode"))
+            Assert.Equal(1, Rig.Setting("specificationDisplayMode"))
             Keys("K32") : Item(2) : Keys("K49", "K49", "K4")
             Assert.True(WaitFor(Function() Setting("calibrator_emulation_mode") = "2"))
             Keys("K26", "K32", "K32") : Item(3) : Keys("K49", "K4")
             Assert.True(WaitFor(Function() File.Exists(NAND & "/Settings/errorlogging.dat")))
             Keys("K26", "K32", "K32") : Item(4) : Keys("K49", "K4")
-            Assert.True(WaitFor(Function() CBool(S("showSpecificationDuringWarmup"))))
+            Assert.True(WaitFor(Function() CBool(Rig.Setting("showSpecificationDuringWarmup"))))
             Dim sent As List(Of String) = Logged(m)
             Assert.Contains("d_setting 1,1", sent) : Assert.Contains("d_setting 6,0", sent) : Assert.Contains("d_setting 7,1", sent)
         Finally
-            SetS("Stored_Passcode", 0L) : SetS("showSpecificationDuringWarmup", False) : SetS("specificationDisplayMode", 0)
+            Rig.Setting("Stored_Passcode") = 0L : Rig.Setting("showSpecificationDuringWarmup") = False : Rig.Setting("specificationDisplayMode") = 0
             For Each n As String In {"specificiation_display_mode", "calibrator_emulation_mode", "errorlogging"}
                 File.Delete(NAND & "/Settings/" & n & ".dat")
             Next
@@ -258,7 +235,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub DateAndTimeAreRefusedWhileTheLockIsOn()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim f As FormMenu = OpenMenu()
         Try
             Dim m As Long = Mark()
@@ -268,14 +245,14 @@ Public Class MenuTests
             Assert.False(Ctl(f, "PanelInput").Visible)
             Assert.DoesNotContain(Logged(m), Function(l) l.StartsWith("SYSTEM:SETDATE"))
         Finally
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             f.Close()
         End Try
     End Sub
 
     <Fact>
     Public Sub UpdateFromUsbCopiesVerifiesAndQuits()
-        SetS("Stored_Passcode", S("System_Passcode"))
+        Rig.Setting("Stored_Passcode") = Rig.Setting("System_Passcode")
         Dim exe As Byte() = Enumerable.Range(0, 9000).Select(Function(i) CByte(i Mod 251)).ToArray()
         File.WriteAllBytes(USB & "/Calibrator.exe", exe)
         File.Copy(NAND & "/Languages/deutsch.4000lang", USB & "/deutsch.4000lang", True)
@@ -293,7 +270,7 @@ Public Class MenuTests
             Assert.True(File.Exists(NAND & "/Languages/deutsch.4000lang"))
             Assert.Empty(boxes)
         Finally
-            SetS("Stored_Passcode", 0L)
+            Rig.Setting("Stored_Passcode") = 0L
             File.Delete(USB & "/deutsch.4000lang") : File.Delete(NAND & "/Update/Calibrator.exe")
             f.Close()
         End Try
@@ -301,17 +278,17 @@ Public Class MenuTests
 
     <Fact>
     Public Sub NetworkImportOfProcedures()
-        Dim saved As String = S("networkUpdatePath")
+        Dim saved As String = Rig.Setting("networkUpdatePath")
         Dim net As String = Path.Combine(Path.GetTempPath(), "hmn-net")
         Directory.CreateDirectory(net)
         File.WriteAllText(net & "/Net Test.4000proc", "x")
-        SetS("networkUpdatePath", net)
+        Rig.Setting("networkUpdatePath") = net
         Dim f As FormMenu = OpenMenu()
         Try
             Keys("K33") : Item(2)
             Assert.True(WaitFor(Function() File.Exists(NAND & "/Procedures/Net Test.4000proc")))
         Finally
-            SetS("networkUpdatePath", saved)
+            Rig.Setting("networkUpdatePath") = saved
             File.Delete(NAND & "/Procedures/Net Test.4000proc")
             f.Close()
         End Try
@@ -326,7 +303,7 @@ Public Class MenuTests
             Assert.True(WaitFor(Function() boxes.Count = 1))
             Assert.StartsWith("COM Port List", boxes(0))
             Keys("K33") : Item(5)
-            Assert.True(WaitFor(Function() CBool(S("debug_mode"))))
+            Assert.True(WaitFor(Function() CBool(Rig.Setting("debug_mode"))))
             Keys("K33") : Item(6)
             Assert.True(WaitFor(Function() File.ReadAllText("LPT1:").EndsWith("End" & Chr(12)), 4000))
             Keys("K33") : Item(7)
@@ -334,7 +311,7 @@ Public Class MenuTests
             Assert.Contains("Communication Success", boxes(1))
             Assert.Contains("STANDIN CALIBRATOR", boxes(1))
         Finally
-            SetS("debug_mode", False)
+            Rig.Setting("debug_mode") = False
             f.Close()
         End Try
     End Sub
@@ -344,7 +321,7 @@ Public Class MenuTests
         Dim f As FormMenu = OpenMenu()
         Keys("K33") : Item(3)
         Assert.True(WaitFor(Function() closed))
-        Assert.Equal(60, S("selected_function"))
+        Assert.Equal(60, Rig.Setting("selected_function"))
         ' As MainForm.UnlockCalibrator opens it.
         Dim u As New FormUnlock(Cal, serialInput)
         Dim uClosed As Boolean
@@ -386,7 +363,7 @@ Public Class MenuTests
         Dim f As FormMenu = OpenMenu()
         Keys("K34")
         Assert.True(WaitFor(Function() closed))
-        Assert.Equal(51, S("selected_function"))
+        Assert.Equal(51, Rig.Setting("selected_function"))
         closed = False
         f = OpenMenu()
         Item(8)

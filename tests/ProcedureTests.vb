@@ -17,7 +17,7 @@ Public Class ProcedureTests
 
     Public Sub New()
         Dim c As Object = Cal
-        SetSetting("selected_function", -1)
+        Setting("selected_function") = -1
         answerTimer.Start()
     End Sub
 
@@ -30,9 +30,9 @@ Public Class ProcedureTests
         For Each t As String In temps
             If File.Exists(t) Then File.Delete(t)
         Next
-        SetSetting("selected_function", -1)
-        SetSetting("enable_measure", False)
-        SetSetting("selectedProcedure", Nothing)
+        Setting("selected_function") = -1
+        Setting("enable_measure") = False
+        Setting("selectedProcedure") = Nothing
         Application.DoEvents()
     End Sub
 
@@ -67,20 +67,6 @@ Public Class ProcedureTests
         Next
     End Sub
 
-    Private Shared ReadOnly SettingsType As Type = GetType(FormMeasure).Assembly.GetType("Calibrator.Settings")
-
-    Private Shared Function Setting(ByVal name As String) As Object
-        Return SettingsType.GetField(name).GetValue(Nothing)
-    End Function
-
-    Private Shared Sub SetSetting(ByVal name As String, ByVal value As Object)
-        SettingsType.GetField(name).SetValue(Nothing, value)
-    End Sub
-
-    Private Function Ctl(ByVal f As Form, ByVal name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
-
     Private Function Temp(ByVal path As String, ByVal ParamArray lines() As String) As String
         Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
         File.WriteAllText(path, String.Join(vbCrLf, lines) & vbCrLf)
@@ -100,7 +86,7 @@ Public Class ProcedureTests
     ''' <summary>Opens the file list as MainForm does (codes 52/55), picks name and presses ENTER.</summary>
     Private Function OpenList(ByVal isProcedure As Boolean) As FormFileLoader
         Dim fl As New FormFileLoader(serialInput, isProcedure)
-        GetType(FormFileLoader).GetMethod("RunOnClose", NonPublic).Invoke(fl, New Object() {New voidDelegate(Sub() Return)})
+        Callback(fl, "RunOnClose", Sub() Return)
         fl.Show()
         Return fl
     End Function
@@ -108,7 +94,7 @@ Public Class ProcedureTests
     Private Function Choose(ByVal fl As FormFileLoader, ByVal name As String) As Object
         Dim list As ListBox = CType(Ctl(fl, "listBoxFiles"), ListBox)
         list.SelectedIndex = list.Items.IndexOf(name)
-        Send("K4")
+        Panel("K4")
         WaitFor(Function() CInt(Setting("selected_function")) <> -1 OrElse messages.Count > 0)
         Return Setting("selectedProcedure")
     End Function
@@ -126,17 +112,9 @@ Public Class ProcedureTests
         Return Ctl(fm, "labelProcedureStatus").Text
     End Function
 
-    ' Rig.Panel appends (File.AppendAllText), which Mono refuses on a FIFO ("does not support seeking").
-    Private Sub Send(ByVal line As String)
-        Using s As New FileStream("panel", FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
-            Dim b() As Byte = System.Text.Encoding.ASCII.GetBytes(line & vbLf)
-            s.Write(b, 0, b.Length)
-        End Using
-    End Sub
-
     Private Sub Keys(ByVal ParamArray k() As String)
         For Each line As String In k
-            Send(line)
+            Panel(line)
             Thread.Sleep(60)
         Next
     End Sub
@@ -167,16 +145,16 @@ Public Class ProcedureTests
         Assert.Null(Choose(fl, "hpr bad"))
         Assert.Contains("Incorrect Field Count [68]", messages.Last())
         Assert.True(fl.Visible)
-        Send("K33")
+        Panel("K33")
         WaitFor(Function() messages.Count = 2)
         Assert.Contains("Are You Sure?", messages.Last())
         Assert.True(File.Exists(bad))
         answer = "Yes"
-        Send("K33")
+        Panel("K33")
         WaitFor(Function() Not File.Exists(bad))
         Assert.False(File.Exists(bad))
         Assert.DoesNotContain("hpr bad", CType(Ctl(fl, "listBoxFiles"), ListBox).Items.Cast(Of String))
-        Send("K34")
+        Panel("K34")
         WaitFor(Function() Not fl.Visible)
         Assert.Equal(62, CInt(Setting("selected_function")))
     End Sub
@@ -185,16 +163,16 @@ Public Class ProcedureTests
     Public Sub MeterTestSetsTheOutputAndJudgesTheTypedReading()
         Dim fm As FormMeasure = Measure(Choose(OpenList(True), "DC Voltage Meter Check"), "PROCEDURE")
         Dim m As Long = Mark()
-        Send("K4")
+        Panel("K4")
         WaitFor(Function() Logged(m).Contains("O100"))
         Assert.Equal("TEST 1 OF 3", Status(fm))
         Keys("K27", "K20", "K20", "K21", "K35", "K36", "K30")
         WaitFor(Function() Ctl(fm, "LabelKeyInput").Text = "100.45m")
-        Send("K4")
+        Panel("K4")
         WaitFor(Function() Ctl(fm, "LabelTestState").Text = "MARGINAL PASS")
         Assert.Equal("MARGINAL PASS", Ctl(fm, "LabelTestState").Text)
         m = Mark()
-        Send("K26")
+        Panel("K26")
         WaitFor(Function() Status(fm) = "TEST 2 OF 3")
         Keys("K27", "K21", "K20", "K20", "K28", "K4")
         WaitFor(Function() Ctl(fm, "LabelTestState").Text.Contains("FAILED"))
@@ -208,7 +186,7 @@ Public Class ProcedureTests
         Dim p As Object = Choose(OpenList(True), "DC Voltage Measure Check")
         Dim m As Long = Mark()
         Dim fm As FormMeasure = Measure(p, "PROCEDURE")
-        Send("K4")
+        Panel("K4")
         Assert.True(WaitFor(Function() Status(fm) = "TEST 2 OF 2", 40000))
         WaitFor(Function() Logged(m).Contains("O10"))
         fm.Close()
@@ -232,7 +210,7 @@ Public Class ProcedureTests
         Dim fm As FormMeasure = Measure(p, "PROCEDURE")
         Assert.Contains("Do you want to proceed with output adjustments during procedure run?", messages.Last())
         Dim m As Long = Mark()
-        Send("K4")
+        Panel("K4")
         Assert.True(WaitFor(Function() Logged(m).Contains("a2"), 40000))
         fm.Close()
         Dim sent As List(Of String) = Logged(m)
@@ -249,15 +227,15 @@ Public Class ProcedureTests
         WaitFor(Function() Ctl(fm, "PanelFinish").Visible)
         Keys("K49", "K49")
         WaitFor(Function() Ctl(fm, "LabelSelectedTest").Text.StartsWith("Selected Test : 3"))
-        Send("K48")
+        Panel("K48")
         WaitFor(Function() Ctl(fm, "LabelSelectedTest").Text.StartsWith("Selected Test : 2"))
-        Send("K25")
+        Panel("K25")
         WaitFor(Function() Status(fm) = "TEST 2 OF 3")
         Assert.Equal("TEST 2 OF 3", Status(fm))
-        Send("K33")
+        Panel("K33")
         WaitFor(Function() Status(fm) = "TEST 1 OF 3")
         Assert.Equal("TEST 1 OF 3", Status(fm))
-        Send("K26")
+        Panel("K26")
         WaitFor(Function() Status(fm) = "TEST 2 OF 3")
         Assert.Equal("TEST 2 OF 3", Status(fm))
         fm.Close()
@@ -276,20 +254,20 @@ Public Class ProcedureTests
             Dim fm As FormMeasure = Measure(Choose(OpenList(True), "DC Voltage Meter Check"), "PROCEDURE")
             Keys("K49", "K4")
             WaitFor(Function() Ctl(fm, "PanelFinish").Visible)
-            Send("K33")
+            Panel("K33")
             WaitFor(Function() File.Exists(saved) AndAlso messages.Any(Function(s) s.Contains("Saved OK")))
             Assert.Equal("42", File.ReadAllText(number))
             Dim lines() As String = File.ReadAllText(saved).Split(New String() {vbCrLf}, StringSplitOptions.None)
             Assert.Equal(3, lines.Length)
             Assert.All(lines, Sub(l) Assert.Equal(69, l.Split(";"c).Length))
-            Send("K32")
+            Panel("K32")
             WaitFor(Function() New FileInfo("LPT1:").Length > 0 AndAlso messages.Any(Function(s) s.StartsWith("Printing Data")))
             Dim printed As String = File.ReadAllText("LPT1:")
             Assert.Contains("Calibraton Engineer: DEMONSTRATION", printed)
             Assert.Contains("Certificate Number: [000042]", printed)
             Assert.Contains("Calibration Procedure: DC Voltage Meter Check", printed)
             Dim m As Long = Mark()
-            Send("K34")
+            Panel("K34")
             WaitFor(Function() Not fm.Visible)
             Assert.Equal(52, CInt(Setting("selected_function")))
             Assert.Equal(New String() {"J0", "*RST"}, Logged(m).Take(2).ToArray())
@@ -308,7 +286,7 @@ Public Class ProcedureTests
         Assert.True(Ctl(fm, "PanelFinish").Visible)
         Assert.Equal("MARGINAL", CStr(p.Items(0).ResultPFM))
         Dim m As Long = Mark()
-        Send("K25")
+        Panel("K25")
         WaitFor(Function() Logged(m).Any(Function(l) l.StartsWith("O5")))
         Assert.Equal("TEST 1 OF 1", Status(fm))
         fm.Close()
@@ -330,7 +308,7 @@ Public Class ProcedureTests
             Dim stored As String = Temp(CStr(Setting("DataFlashPath")) & "\[000078] hpr export.4000cal", TestLine(0, "1", 1, "2", 2, "1", 3, "1", 4, "5V DC", 5, "5", 8, "0.01"))
             temps.Add(CStr(Setting("DataUSBPath")) & "\[000078] hpr export.4000cal")
             Dim menu As New FormMenu(Cal, serialInput)
-            GetType(FormMenu).GetMethod("RunOnClose", NonPublic).Invoke(menu, New Object() {New voidDelegate(Sub() Return)})
+            Callback(menu, "RunOnClose", Sub() Return)
             menu.Show()
             Keys("K48", "K48", "K4")
             WaitFor(Function() messages.Count > 0)

@@ -7,25 +7,17 @@ Public Class RemoteTests
         ForgetOptions()
     End Sub
 
-    ' Settings is Friend in the program: its shared fields are reached by name.
-    Private Shared Function Setting(ByVal name As String) As Object
-        Return GetType(SerialInput).Assembly.GetType("Calibrator.Settings").GetField(name).GetValue(Nothing)
-    End Function
-    Private Shared Sub SetSetting(ByVal name As String, ByVal value As Object)
-        GetType(SerialInput).Assembly.GetType("Calibrator.Settings").GetField(name).SetValue(Nothing, value)
-    End Sub
-
     ''' <summary>Runs CMD: lines as CalibratorPort hands them over, in one emulation mode, and returns what the stand-in received.</summary>
     Private Function Remote(ByVal mode As Integer, ByVal ParamArray lines As String()) As List(Of String)
         Dim m As Long = Mark()
-        SetSetting("emulationMode", mode)
+        Setting("emulationMode") = mode
         Try
             ' A PC waits for each answer; a query's DiscardOutBuffer would drop lines not yet sent.
             For Each l As String In lines
                 serialInput.SerialCommand("CMD:" & l) : Thread.Sleep(150)
             Next
         Finally
-            SetSetting("emulationMode", 0)
+            Setting("emulationMode") = 0
         End Try
         Thread.Sleep(300)
         Return Logged(m)
@@ -57,7 +49,7 @@ Public Class RemoteTests
     <Fact>
     Public Sub RemoteLineClosesFunctionMenuToTheRemotePageAndLocalLineLeaves()
         Dim f As New FormFunction(Cal, serialInput)
-        GetType(FormFunction).GetMethod("RunOnClose", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance).Invoke(f, New Object() {New voidDelegate(Sub() Return)})
+        Callback(f, "RunOnClose", Sub() Return)
         Try
             f.Show()
             serialInput.SerialCommand("REMOTE")
@@ -68,7 +60,7 @@ Public Class RemoteTests
         Finally
             f.Close() : f.Dispose()
             Cal.remoteMode = False
-            SetSetting("selected_function", -1)
+            Setting("selected_function") = -1
         End Try
     End Sub
 
@@ -100,7 +92,7 @@ Public Class RemoteTests
     <Fact>
     Public Sub IdentityModeSetsOutputAndAnswersStatusQueries()
         Cal.reset()
-        SetSetting("remoteErrorCode", 0)
+        Setting("remoteErrorCode") = 0
         Dim sent As List(Of String) = Remote(2, "OUT 1.5V", "OUT?", "OUT 1V,1000HZ", "OUT?", "OPER", "FUNC?", "STBY", "*RST", "FUNC?", "ERR?", "*SRE 32", "*STB?")
         Dim all As String = String.Join("|", sent)
         Has("r2|O1.5|CHKSTATE?", all)

@@ -1,19 +1,30 @@
 ''' <summary>
 ''' Joins the program's own objects as Program.Main does (SerialInput, CalibratorPort on COM6,
 ''' Calibrator) against the hardware stand-in that tests/run starts in the working folder, and
-''' reads what the stand-in logged. All tests share the one port, so they run one at a time.
+''' reads what the stand-in logged; it holds the helpers the test classes share. All tests share the one port, so they run one at a time.
 ''' </summary>
 Public Module Rig
     Private _cal As Global.Calibrator.Calibrator
     Public serialInput As SerialInput
+    Private ReadOnly settingsType As Type = GetType(SerialInput).Assembly.GetType("Calibrator.Settings")
 
     ' The xunit runner starts in the test assembly's folder; the ports and the log are in the run folder.
     ' Program.Main points the signal generator at the shipped setting (127.0.0.1); so do the tests,
     ' so that none of them reaches the fixed address in Settings.vb.
     Sub New()
         Directory.SetCurrentDirectory(Environment.GetEnvironmentVariable("RUN_DIR"))
-        GetType(SerialInput).Assembly.GetType("Calibrator.Settings").GetField("signalGeneratorIPAddress").SetValue(Nothing, Net.IPAddress.Loopback)
+        Setting("signalGeneratorIPAddress") = Net.IPAddress.Loopback
     End Sub
+
+    ''' <summary>Reads or writes a shared field of the program's Settings (the class is Friend, so its fields are reached by name).</summary>
+    Public Property Setting(ByVal name As String) As Object
+        Get
+            Return settingsType.GetField(name).GetValue(Nothing)
+        End Get
+        Set(ByVal value As Object)
+            settingsType.GetField(name).SetValue(Nothing, value)
+        End Set
+    End Property
 
     Public ReadOnly Property Cal As Global.Calibrator.Calibrator
         Get
@@ -48,6 +59,16 @@ Public Module Rig
         Using w As New StreamWriter(New FileStream("panel", FileMode.Open, FileAccess.Write, FileShare.ReadWrite))
             w.Write(line & vbLf)
         End Using
+    End Sub
+
+    ''' <summary>The first control of the form, at any depth, with the name.</summary>
+    Public Function Ctl(ByVal f As Form, ByVal name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>Hands a callback to a form's Friend method that takes one (RunOnClose, RunOnQuit), as MainForm does.</summary>
+    Public Sub Callback(ByVal f As Object, ByVal name As String, ByVal d As voidDelegate)
+        f.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {d})
     End Sub
 
     ''' <summary>Waits up to ms for cond, pumping the message queue so Invoke and timers run.</summary>
