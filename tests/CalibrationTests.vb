@@ -13,7 +13,6 @@ Public Class CalibrationTests
         Cal.set_range(1)
         form = CType(Activator.CreateInstance(GetType(FormCalibration), BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Object() {Cal, serialInput}, Nothing), FormCalibration)
         Callback(form, "RunOnClose", Sub() closed = True)
-        Cursor.Position = New Drawing.Point(1023, 767)    ' no hover over the touch list
         form.Show()
         Application.DoEvents()
         Return form

@@ -11,10 +11,6 @@ Public Class MenuTests
     Private closed, quit As Boolean
     Private Const NAND As String = "/NANDFlash", USB As String = "/USBDisk"
 
-    ' The pointer rests off the forms, as no finger is on the screen.
-    Public Sub New()
-        Cursor.Position = New Drawing.Point(1000, 740)
-    End Sub
 
     Private Sub boxTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles boxTimer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()

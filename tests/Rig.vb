@@ -13,6 +13,9 @@ Public Module Rig
     ' so that none of them reaches the fixed address in Settings.vb.
     Sub New()
         Directory.SetCurrentDirectory(Environment.GetEnvironmentVariable("RUN_DIR"))
+        ' The pointer rests off the forms, as no finger is on the screen; a pointer over a touch list
+        ' would move its selection.
+        Cursor.Position = New Drawing.Point(1023, 767)
         Setting("signalGeneratorIPAddress") = Net.IPAddress.Loopback
     End Sub
 
