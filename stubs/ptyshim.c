@@ -1,10 +1,15 @@
 /* pty ioctl shim (LD_PRELOAD): Mono's SerialPort sets and reads the modem lines when it opens a
    port, and on kernels >= 5.13 a pty answers TIOCMGET/TIOCMSET/TIOCMBIS/TIOCMBIC with ENOTTY, so
-   the open fails. For a terminal that refuses them, this answers those four requests itself. */
+   the open fails. For a terminal that refuses them, this answers those four requests itself.
+   It also keeps a pty's written output when the program discards unsent output (DiscardOutBuffer
+   before each query): on a serial line those bytes would long since have gone out, on a pty they
+   can still wait for the far end's reader, and a command written just before a query was lost. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <errno.h>
 #include <stdarg.h>
+#include <string.h>
+#include <termios.h>
 #include <unistd.h>
 #include <sys/ioctl.h>
 
@@ -26,4 +31,13 @@ int ioctl(int fd, unsigned long req, ...)
         errno = 0; return 0;
     }
     return r;
+}
+
+int tcflush(int fd, int queue)
+{
+    static int (*real)(int, int);
+    const char *name = ttyname(fd);
+    if (!real) real = (int (*)(int, int))dlsym(RTLD_NEXT, "tcflush");
+    if (queue == TCOFLUSH && name && strncmp(name, "/dev/pts/", 9) == 0) return 0;
+    return real(fd, queue);
 }
