@@ -1873,6 +1873,7 @@ Public Class Calibrator
                 '---- DEPC Range ------
                 If Range >= 151 AndAlso Range <= 155 Then
 
+                    new_value = (new_value * Formatting.prefixScaleFactor(new_prefix))
                     If new_value <= 0.0001D Then
 
                         Select Case new_value
