@@ -85,11 +85,48 @@ Public Class AdapterTests
     End Sub
 
     <Fact>
+    Public Sub ClampCoilEntrySends10AThroughA50TurnCoil()
+        Cal.set_range(1)
+        WithMainForm(Sub(mf)
+                         Dim m As Long = Mark()
+                         Start(14, mf)
+                         Assert.Equal(New String() {"r13", "r14", "O200"}, Logged(m).Where(Function(l) l.StartsWith("r") Or l.StartsWith("O")).ToArray())
+                         Assert.Equal("50 Turn coil selected ", Find(mf, "Labelmode").Text)
+                     End Sub)
+        Cal.set_range(1)
+    End Sub
+
+    <Fact>
+    Public Sub PicoampSourceEntryTakesAValueTypedWithItsPrefix()
+        Cal.set_range(1)
+        WithMainForm(Sub(mf)
+                         Dim m As Long = Mark()
+                         Start(16, mf)
+                         Keys("K36", "K20", "K150", "K39", "K4")
+                         Assert.Equal(New String() {"r151", "r152", "O50"}, Logged(m).Where(Function(l) l.StartsWith("r") Or l.StartsWith("O")).ToArray())
+                     End Sub)
+        Cal.set_range(1)
+    End Sub
+
+    <Fact>
+    Public Sub AmplifierEntrySetsRange17AndTakesATypedCurrent()
+        Cal.set_range(1)
+        WithMainForm(Sub(mf)
+                         Dim m As Long = Mark()
+                         Start(20, mf)
+                         Keys("K36", "K20", "K39", "K4")
+                         Assert.Equal(New String() {"r17", "O0", "O50"}, Logged(m).Where(Function(l) l.StartsWith("r") Or l.StartsWith("O")).ToArray())
+                     End Sub)
+        Cal.set_range(1)
+    End Sub
+
+    <Fact>
     Public Sub TcMeasureShowsReadingAndSetsTypeColdJunctionUnitsAndOutput()
         Cal.set_range(134)
         WithAdapter(Modes.tc_measure,
             Sub(f)
-                Assert.True(WaitFor(Function() Find(f, "LabelMainDigits").Text = "+23.45°C"))
+                ' A status reply still on its way from an earlier test may carry the old range; the form's next poll restores it.
+                Assert.True(WaitFor(Function() Find(f, "LabelMainDigits").Text = "+23.45°C" AndAlso Cal.Range = 134))
                 Assert.Equal("+22.10°C", Find(f, "label_max").Text)
                 Dim m As Long = Mark()
                 Touch(Button(f, "panelAux", "J"))
