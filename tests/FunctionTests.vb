@@ -40,6 +40,24 @@ Public Class FunctionTests
         Return closed
     End Function
 
+    ''' <summary>Picks entries in turn as the knob and Enter do: the knob moves from the selection shown ("2/10") to the entry.</summary>
+    Private Shared Sub Pick(ByVal f As Form, ParamArray ByVal entries() As Integer)
+        For Each n As Integer In entries
+            CType(f, FormFunction).HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, n - CInt(Text(f, "LabelDial").Split("/"c)(0))))
+            CType(f, FormFunction).HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, ""))
+        Next
+    End Sub
+
+    ''' <summary>Touches the form's Help key and returns the heading and picture of the FormHelp it opens, closing it.</summary>
+    Private Shared Function Help(ByVal f As Form) As String
+        Invoke(f.Controls.Find("PanelStatus", True)(0).Controls.Cast(Of Control)().First(Function(b) b.Text = "Help"), "OnClick", EventArgs.Empty)
+        Dim h As FormHelp = Application.OpenForms.OfType(Of FormHelp)().Single()
+        Dim shown As String = h.Controls.OfType(Of Label)().First().Text & " | " & h.picture
+        h.Close()
+        h.Dispose()
+        Return shown
+    End Function
+
     <Fact>
     Public Sub FunctionMenuKnobAndSelectPicksACVoltage()
         Cal.set_range(1)
@@ -185,6 +203,119 @@ Public Class FunctionTests
         Finally
             Cal.SSG_Close_Socket()
             Cal.reset()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FunctionMenuCurrentCapacitanceFrequencyInductanceAndPwmEntries()
+        Cal.set_range(1)
+        Setting("selected_function") = -1
+        Dim m As Long = Mark()
+        Run(New FormFunction(Cal, serialInput), Sub(f) Pick(f, 2, 2))    ' AC current
+        Assert.Equal(31, Cal.Range)
+        Run(New FormFunction(Cal, serialInput), Sub(f) Pick(f, 4, 1))    ' passive capacitance, from 1 nF
+        Assert.Equal(67, Cal.Range)
+        Run(New FormFunction(Cal, serialInput), Sub(f) Pick(f, 5))       ' frequency
+        Assert.Equal(96, Cal.Range)
+        Run(New FormFunction(Cal, serialInput), Sub(f) Pick(f, 8))       ' inductance
+        Assert.Equal(76, Cal.Range)
+        Run(New FormFunction(Cal, serialInput), Sub(f) Pick(f, 6))       ' PWM: MainForm opens FormPWM on code 6
+        Assert.Equal(6, Setting("selected_function"))
+        Setting("selected_function") = -1
+        Assert.Equal(New String() {"r31", "r61", "r67", "r96", "r76"}, Logged(m).Where(Function(l) l.StartsWith("r")).SkipWhile(Function(l) l = "r1").ToArray())
+        Cal.set_range(1)
+    End Sub
+
+    <Fact>
+    Public Sub WorkstationSubMenuSetsARangeAndExitLeavesWorkstationMode()
+        Setting("selected_function") = -1
+        Dim m As Long = Mark()
+        Run(New FormFunction(Cal, serialInput, True), Sub(f) Pick(f, 6, 5))    ' continuity
+        Assert.Equal(145, Cal.Range)
+        Assert.True(Cal.workstationMode)
+        Run(New FormFunction(Cal, serialInput, True), Sub(f)
+            Assert.Equal("EA015 Workstation Menu", Text(f, "labelHeading"))    ' in workstation mode the adapter menu opens there
+            Pick(f, 9)
+            Assert.Equal("Function Menu", Text(f, "labelHeading"))
+        End Sub)
+        Assert.False(Cal.workstationMode)
+        Dim sent As List(Of String) = Logged(m)
+        Assert.Equal(New String() {"p16777216", "p0"}, sent.Skip(sent.IndexOf("p16777216")).Take(2).ToArray())
+        Cal.set_range(1)
+    End Sub
+
+    <Fact>
+    Public Sub FunctionMenuGreysAndRefusesEntriesWhoseOptionIsMissing()
+        StandInSetting("options", "1111100111101111111111011111")    ' no inductance, PWM, simulated R/C, AC current
+        ForgetOptions()
+        Setting("selected_function") = -1
+        Dim m As Long = Mark()
+        Try
+            Run(New FormFunction(Cal, serialInput), Sub(f)
+                Assert.Equal(Drawing.Color.DarkGray, f.Controls.Find("Label6", True)(0).ForeColor)
+                Assert.Equal(Drawing.Color.DarkGray, f.Controls.Find("Label8", True)(0).ForeColor)
+                Assert.NotEqual(Drawing.Color.DarkGray, f.Controls.Find("Label5", True)(0).ForeColor)
+                Pick(f, 6)
+                Assert.Equal("Function Menu", Text(f, "labelHeading"))
+                Pick(f, 2)                                                  ' Current page: AC greyed, refused
+                Assert.Equal(Drawing.Color.DarkGray, f.Controls.Find("Label2", True)(0).ForeColor)
+                Pick(f, 2)
+                Assert.Equal("Current Menu", Text(f, "labelHeading"))
+            End Sub)
+            Assert.Equal(-1, Setting("selected_function"))
+            Assert.DoesNotContain(Logged(m), Function(l) l.StartsWith("r"))
+        Finally
+            StandInSetting("options", Nothing)
+            ForgetOptions()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HelpOnScopePowerAndPwmOpensTheirDiagram()
+        Cal.GetType().GetMethod("setPWMMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Run(New FormPWM(Cal, serialInput), Sub(f) Assert.Equal("Pulse Width Modulation / Duty Cycle Connection Diagram | connections_pwm", Help(f)))
+        Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Run(New FormScope(Cal, serialInput), Sub(f) Assert.Equal("Connection Help Image Not Available | connections_EA3025A", Help(f)))
+        Cal.GetType().GetMethod("setPowerMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True, False})
+        Run(New FormPower(Cal, serialInput), Sub(f) Assert.Equal("Connection Help Image Not Available | connections_EA3025A", Help(f)))
+        Cal.reset()
+        Setting("selected_function") = -1
+    End Sub
+
+    <Fact>
+    Public Sub PowerCoilButtonsAppearWithACoilCurrentAndSwitchTheCoil()
+        Cal.GetType().GetMethod("setPowerMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True, False})
+        Dim m As Long = Mark()
+        ' The 60 A entry asks whether to use an EA002 coil; the timer answers Yes.
+        Dim answer As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+            For Each box As FormMessage In Application.OpenForms.OfType(Of FormMessage)().Where(Function(b) b.Visible AndAlso b.Height > 200).ToList()
+                box.CloseForm(box.Controls.Find("PanelButton", True)(0).Controls.Cast(Of Control)().First(Function(k) k.Text = "Yes"), EventArgs.Empty)
+            Next
+        End Sub
+        Try
+            Run(New FormPower(Cal, serialInput), Sub(f)
+                Dim h As FormPower = CType(f, FormPower)
+                Dim coil As Control = f.Controls.Find("PanelCoil", True)(0)
+                Assert.False(coil.Visible)
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))
+                answer.Start()
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "60"))
+                answer.Stop()
+                Assert.True(coil.Visible)
+                Assert.Equal("50 Turn coil selected", Text(f, "LabelCoilTurns"))
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1.5"))
+                Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text = "10 Turn"), "OnClick", EventArgs.Empty)
+                Assert.Equal("10 Turn coil selected", Text(f, "LabelCoilTurns"))
+                Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text.StartsWith("Direct")), "OnClick", EventArgs.Empty)    ' 1.5 A is beyond the range: refused
+                Assert.Equal("10 Turn coil selected", Text(f, "LabelCoilTurns"))
+            End Sub)
+            Assert.Equal(New String() {"C1.2", "C0.03", "C0.15"}, Logged(m).Where(Function(l) l.StartsWith("C") And l <> "CHKSTATE?").SkipWhile(Function(l) l = "C0.000000").ToArray())
+        Finally
+            answer.Dispose()
+            Setting("power_coil_turns") = 0
+            Cal.reset()
+            Setting("selected_function") = -1
         End Try
     End Sub
 End Class
