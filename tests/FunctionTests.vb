@@ -72,6 +72,7 @@ Public Class FunctionTests
         End Sub)
         Assert.True(closed)
         Assert.Equal(21, Cal.Range)
+        WaitFor(Function() Logged(m).Contains("CHKSTATE?"))
         Assert.Equal(New String() {"S1", "r21", "CHKSTATE?"}, Logged(m).SkipWhile(Function(l) l = "r1").ToArray()) ' r1 may be logged after the mark
     End Sub
 
