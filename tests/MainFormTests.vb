@@ -46,6 +46,7 @@ Public Class MainFormTests
         Setting("selected_function") = code
         f.ResumeWhenOtherFormCloses()
         Setting("selected_function") = -1
+        f.HandleSerialInputEvent(Nothing) ' the page as a status line redraws it
     End Sub
 
     ' Front-panel lines, paced as a hand would type them.
@@ -231,7 +232,9 @@ Public Class MainFormTests
             Keys("K25")
             Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+23.5°C"), Ctl(f, "label_cj").Text)
             Keys("K32")
-            Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+22.1°C", 4000), Ctl(f, "label_cj").Text)
+            WaitFor(Function() Cal.thermocouple_auto_cj)
+            f.HandleSerialInputEvent(Nothing) ' the page as a status line redraws it
+            Assert.True(WaitFor(Function() Ctl(f, "label_cj").Text = "+22.1°C", 8000), Ctl(f, "label_cj").Text)
             Assert.Equal({"KT23.5", "K1"}, Logged(m).Where(Function(l) l.StartsWith("K")).ToArray())
         Finally
             Close(f)

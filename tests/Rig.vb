@@ -42,7 +42,14 @@ Public Module Rig
 
     ''' <summary>The size of the stand-in's log, to read what is logged after it.</summary>
     Public Function Mark() As Long
-        Return New FileInfo("standin.log").Length
+        ' What the program wrote just before is logged a moment later: wait until the log is still.
+        Dim size As Long = -1
+        Do
+            Dim now As Long = New FileInfo("standin.log").Length
+            If now = size Then Return now
+            size = now
+            Thread.Sleep(150)
+        Loop
     End Function
 
     ''' <summary>The lines the stand-in logged since the mark for one link and direction, e.g. "COM6 &lt;".</summary>
