@@ -45,9 +45,9 @@ Public Module Rig
         ' What the program wrote just before is logged a moment later: wait until the log is still.
         Dim size As Long = -1
         Do
-            Dim now As Long = New FileInfo("standin.log").Length
-            If now = size Then Return now
-            size = now
+            Dim length As Long = New FileInfo("standin.log").Length
+            If length = size Then Return length
+            size = length
             Thread.Sleep(150)
         Loop
     End Function
