@@ -221,7 +221,7 @@ Public Class MenuTests
             Dim sent As List(Of String) = Logged(m)
             Assert.Contains("d_setting 1,1", sent) : Assert.Contains("d_setting 6,0", sent) : Assert.Contains("d_setting 7,1", sent)
         Finally
-            Rig.Setting("Stored_Passcode") = 0L : Rig.Setting("showSpecificationDuringWarmup") = False : Rig.Setting("specificationDisplayMode") = 0
+            Rig.Setting("Stored_Passcode") = 0L : Rig.Setting("showSpecificationDuringWarmup") = False : Rig.Setting("specificationDisplayMode") = 0 : Rig.Setting("emulationMode") = 0
             For Each n As String In {"specificiation_display_mode", "calibrator_emulation_mode", "errorlogging"}
                 File.Delete(NAND & "/Settings/" & n & ".dat")
             Next
