@@ -35,10 +35,7 @@ Public Class MainFormTests
         f.Dispose()
         ' The option reply the form's entries cached is dropped, so the next user reads it afresh.
         ForgetOptions()
-        ' The form's timers have no container, so they outlive it unless stopped.
-        For Each t As Reflection.FieldInfo In GetType(MainForm).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(Windows.Forms.Timer))
-            CType(t.GetValue(f), Windows.Forms.Timer).Dispose()
-        Next
+        StopTimers(f)
     End Sub
 
     ' Runs a pending function code as the main form does when a child form closes.
