@@ -1527,14 +1527,13 @@ Public Class Calibrator
                 End If
 
             Else
-                If Fluke_Compatability_Mode = True Then
-                    ' number is in engineering format
-                    new_value = Decimal.Parse(s, Globalization.NumberStyles.Any)
-                End If
+                ' number is in engineering format; the letters after its last digit are dropped
+                new_value = Decimal.Parse(s.Substring(0, s.LastIndexOfAny("0123456789".ToCharArray) + 1), Globalization.NumberStyles.Any)
             End If
-            ' The value is rounded to the decimal places of the current range, before any range
-            ' change. For example, 1.23456 on a 4-place range becomes 1.2346.
-            new_value = System.Math.Round(new_value, CalibratorLimits.dpForRange(current_range))
+            ' A value in the current range's unit and display prefix is rounded to that range's
+            ' decimal places, so 1.23456 on a 4-place range becomes 1.2346. Any other value is
+            ' left whole for the range or field it goes to.
+            If new_unit = unitForRange(current_range) AndAlso new_prefix = CalibratorLimits.prefixForDisplay(current_range) Then new_value = System.Math.Round(new_value, CalibratorLimits.dpForRange(current_range))
 
             ' Range hold is released when the unit differs from the held range's unit. Frequency
             ' entries keep the hold.
@@ -1851,6 +1850,7 @@ Public Class Calibrator
 
                 '---- PWM Level---
                 If Calibrator_Mode = CalibratorMode.PWM And new_unit = CalibratorLimits.unit.VoltLevelPWM Then
+                    new_value = (new_value * Formatting.prefixScaleFactor(new_prefix))
                     If CalibratorLimits.isPWMLevelOK(new_value) Then
                         PWMLevel.number = new_value
                         send_PWM_level_command()
@@ -1862,6 +1862,7 @@ Public Class Calibrator
 
                 '---- PWM Offset---
                 If Calibrator_Mode = CalibratorMode.PWM And new_unit = CalibratorLimits.unit.VoltOffsetPWM Then
+                    new_value = (new_value * Formatting.prefixScaleFactor(new_prefix))
                     If CalibratorLimits.isPWMOffsetOK(new_value) Then
                         PWMOffset.number = new_value
                         send_PWM_offset_command()

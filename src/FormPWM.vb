@@ -717,9 +717,10 @@ Partial Public Class FormPWM
         labelKeyInput.Text = CStr(e.value)
         PanelKeyInput.Visible = (labelKeyInput.Text <> "")
       ElseIf e.type = SerialInputEventArgs.EventType.Value Then
-        ' A value ending in a digit has no units, so the unit of the focused field is appended.
+        ' A value ending in a digit or a prefix has no units, so the unit of the focused field is
+        ' appended.
         If CStr(e.value) <> "" Then
-          If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) Then unit = ""
+          If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) AndAlso Not "nμmkMG".Contains(NumConv.Right(CStr(e.value), 1)) Then unit = ""
           calibrator.setValue(CStr(e.value) & unit, True, False)
         End If
         UpdateNumberDisplay()

@@ -257,7 +257,7 @@ Public Class FormPower
                     Settings.power_coil_turns = 50
             End Select
             'check value remains in range and if not don't update settings
-            If (Not CalibratorLimits.isInRange(Settings.power_current_range, calibrator.PowerCurrentDigits.number, False)) Then
+            If (Not CalibratorLimits.isInRange(CalibratorLimits.rangeForNumber(calibrator.PowerCurrentDigits.number, CalibratorLimits.unit.AmpPower, calibrator.FrequencyDigits.number), calibrator.PowerCurrentDigits.number, False)) Then
                 ' Zero turns means direct output, so the message says no coil is selected rather
                 ' than naming a turn count.
                 If Settings.power_coil_turns = 0 Then
@@ -632,9 +632,10 @@ Public Class FormPower
                 labelKeyInput.Text = CStr(e.value)
                 PanelKeyInput.Visible = (labelKeyInput.Text <> "")
             ElseIf e.type = SerialInputEventArgs.EventType.Value Then
-                ' A value ending in a digit has no units, so it goes to the field with the focus.
+                ' A value ending in a digit or a prefix has no units, so it goes to the field with
+                ' the focus.
                 If CStr(e.value) <> "" Then
-                    If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) Then
+                    If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) AndAlso Not "nμmkMG".Contains(NumConv.Right(CStr(e.value), 1)) Then
                         calibrator.setValue(CStr(e.value), True, False)
                     ElseIf d = Calibrator.Digits.PowerPhase Then
                         calibrator.setPowerPhase(CDec(e.value))

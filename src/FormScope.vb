@@ -1264,7 +1264,18 @@ Public Class FormScope
                 labelKeyInput.Text = CStr(e.value)
                 PanelKeyInput.Visible = (labelKeyInput.Text <> "")
             ElseIf e.type = SerialInputEventArgs.EventType.Value Then
-                If CStr(e.value) <> "" Then SetOutputValue(CStr(e.value))
+                ' The power field takes dBm within the generator's limits, as its knob does. On range
+                ' 119 a frequency typed with a prefix is read here, as SetOutputValue reads MHz.
+                If CStr(e.value) = "" Then
+                ElseIf d = calibrator.Digits.ScopePower Then
+                    If CalibratorLimits.SSG_isPowerInRange(CDec(e.value), calibrator.MainDigits.number) Then calibrator.ScopePowerDigits.number = CDec(e.value)
+                ElseIf calibrator.Range = 119 AndAlso Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) Then
+                    Dim hz As Decimal = Math.Round(NumConv.Convert_To_Base(CStr(e.value).Replace("Hz", "")))
+                    calibrator.SetInputErrorState(Not CalibratorLimits.SSG_isFreqInRange(hz))
+                    If CalibratorLimits.SSG_isFreqInRange(hz) Then calibrator.MainDigits.number = hz
+                Else
+                    SetOutputValue(CStr(e.value))
+                End If
                 UpdateNumberDisplay()
             ElseIf e.type = SerialInputEventArgs.EventType.Menu Then
                 MenuButton(Fix(e.value))

@@ -111,7 +111,9 @@ Public Class FunctionTests
         Dim closed As Boolean = Run(New FormPower(Cal, serialInput), Sub(f)
             Dim h As FormPower = CType(f, FormPower)
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))
-            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "0.6"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "600m"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 2))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "0.2k"))     ' a prefix ending: 200 Hz, not volts
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "30"))
             Assert.Equal("0.600000A", Text(f, "labelCurrentDigits"))
@@ -122,7 +124,8 @@ Public Class FunctionTests
         Assert.Equal(51, Setting("selected_function"))
         Setting("selected_function") = -1
         Dim sent As List(Of String) = Logged(m)
-        Assert.Contains("C0.6", sent)
+        Assert.Contains("C0.600", sent)
+        Assert.Contains("F200.0", sent)
         Assert.Contains("M30", sent)
         Assert.Equal("*RST", sent.Last(Function(l) l.StartsWith("*")))
     End Sub
@@ -135,9 +138,11 @@ Public Class FunctionTests
             Dim h As FormPWM = CType(f, FormPWM)
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "25"))
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))
-            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "2"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "2.75"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "0.05"))
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 2))
-            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1000"))
+            h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1k"))
             Assert.Contains("25", Text(f, "labelMainDigits"))
             Assert.Contains("1000", Text(f, "labelFreqDigits").Replace(",", ""))
             h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))
@@ -147,7 +152,8 @@ Public Class FunctionTests
         Setting("selected_function") = -1
         Dim sent As List(Of String) = Logged(m)
         Assert.Contains("F1000", sent)
-        Assert.True(sent.Exists(Function(l) l.StartsWith("PWM_LEVEL2")), String.Join(" ", sent))
+        Assert.Contains("PWM_LEVEL2.75", sent)     ' the level's and offset's own decimals, not range 97's one
+        Assert.Contains("DC_OFFSET0.05", sent)
         Assert.Equal("*RST", sent.Last(Function(l) l.StartsWith("*")))
     End Sub
 
@@ -190,6 +196,9 @@ Public Class FunctionTests
                 h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Increment, 2))
                 h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 3))      ' High Bandwidth: r119, socket
                 h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1000")) ' MHz
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1.5GHz"))
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 1))      ' Power
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "-10"))
                 h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.OutputOn, True))
                 Assert.Equal(New String() {":PWR:RF:ON"}, Logged(m, "SSG <").Where(Function(l) l.StartsWith(":PWR:RF")).ToArray())
                 h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Menu, 4))      ' Back: RF off
@@ -199,6 +208,7 @@ Public Class FunctionTests
             Dim i As Integer = ssg.IndexOf(":FREQ:1000000000Hz")
             Assert.True(i >= 0, String.Join(" ", ssg))
             Assert.Equal(":PWR:-19.81", ssg(i + 2))
+            Assert.Equal({":FREQ:1500000000Hz", ":PWR:-9.78"}, ssg.Where(Function(l) l = ":FREQ:1500000000Hz" Or l = ":PWR:-9.78").ToArray())
             Assert.Equal(New String() {":PWR:RF:ON", ":PWR:RF:OFF"}, ssg.Where(Function(l) l.StartsWith(":PWR:RF")).ToArray())
             Assert.Contains("r119", Logged(m))
         Finally
@@ -308,10 +318,15 @@ Public Class FunctionTests
                 h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "1.5"))
                 Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text = "10 Turn"), "OnClick", EventArgs.Empty)
                 Assert.Equal("10 Turn coil selected", Text(f, "LabelCoilTurns"))
-                Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text.StartsWith("Direct")), "OnClick", EventArgs.Empty)    ' 1.5 A is beyond the range: refused
-                Assert.Equal("10 Turn coil selected", Text(f, "LabelCoilTurns"))
+                Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text.StartsWith("Direct")), "OnClick", EventArgs.Empty)    ' 1.5 A directly
+                answer.Start()
+                h.HandleSerialInputEvent(Ev(SerialInputEventArgs.EventType.Value, "40"))    ' 50 turns again
+                answer.Stop()
+                Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text = "2 Turn"), "OnClick", EventArgs.Empty)     ' 20 A per turn
+                Invoke(coil.Controls.Cast(Of Control)().First(Function(b) b.Text.StartsWith("Direct")), "OnClick", EventArgs.Empty)    ' 40 A directly: refused
+                Assert.Equal("2 Turn coil selected", Text(f, "LabelCoilTurns"))
             End Sub)
-            Assert.Equal(New String() {"C1.2", "C0.03", "C0.15"}, Logged(m).Where(Function(l) l.StartsWith("C") And l <> "CHKSTATE?").SkipWhile(Function(l) l = "C0.000000").ToArray())
+            Assert.Equal(New String() {"C1.2", "C0.03", "C0.15", "C1.5", "C0.8", "C20"}, Logged(m).Where(Function(l) l.StartsWith("C") And l <> "CHKSTATE?").SkipWhile(Function(l) l = "C0.000000").ToArray())
         Finally
             answer.Dispose()
             Setting("power_coil_turns") = 0

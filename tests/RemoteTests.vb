@@ -69,13 +69,12 @@ Public Class RemoteTests
         Cal.reset()
         ' OUTP ON reads the status back, so OUTP? and OUTP OFF see the output on; every segment runs.
         Dim sent As String = String.Join("|", Remote(0, "OUTP ON", "SOUR:VOLT 1.5;OUTP?", "OUTP OFF", "SOUR:CURR 0.01",
-            "SOUR:RES 1000", "SOUR:CAP 0.000001", "SETDATE01,02", "SOUR:VOLT 1", "INCR0.1", "*TST?"))
+            "SOUR:RES 1000", "SOUR:CAP 1E-6", "SOUR:CAP 0.0000047", "SETDATE01,02", "SOUR:VOLT 1", "INCR0.1", "*TST?"))
         Has("S0|CHKSTATE?|", sent)
         Has("r2|O1.5|REPLY:F1|S1|CHKSTATE?", sent)
         Has("r13|O10", sent)
         Has("r166|O1", sent)
-        Has("r193|", sent)
-        Has("|O1|REPLY:F*7", sent)
+        Has("r193|O1|O4.7|REPLY:F*7", sent)
         Has("O1|O1.1|SLFCHK|REPLY:F0", sent)
     End Sub
 
