@@ -327,7 +327,9 @@ Public Class MenuTests
             Assert.True(u.Controls.Find("panelButtons", True)(0).Controls.Cast(Of Control).Any(Function(b) b.Visible AndAlso b.Text = "CANCEL"))
             Dim m As Long = Mark()
             Keys("123", "K4")
-            Assert.True(WaitFor(Function() uClosed, 25000))
+            ' The refused code reads as refused (REMAINING -1 once), and the lock screen stays.
+            Assert.True(WaitFor(Function() boxes.Any(Function(b) b.StartsWith("Calibrator was not unlocked")), 25000))
+            Assert.False(uClosed)
             Assert.Contains("UNLOCK:REFUSED", Logged(m, "COM6 >"))
             Assert.Contains("SYSTEM:UNLOCK 123", Logged(m))
             Assert.True(Cal.Get_lock_Status())
@@ -346,7 +348,8 @@ Public Class MenuTests
         Try
             Assert.False(u.Controls.Find("panelButtons", True)(0).Controls.Cast(Of Control).Any(Function(b) b.Visible AndAlso b.Text = "CANCEL"))
             Assert.Contains("EXPIRED", u.Controls.Find("labelHeading", True)(0).Text)
-            Keys("K25")
+            Keys("K25", "111", "K4")
+            Assert.True(WaitFor(Function() boxes.Any(Function(b) b.StartsWith("Calibrator was not unlocked")), 25000))
             Assert.False(WaitFor(Function() uClosed, 1500))
         Finally
             StandInSetting("remaining", Nothing)

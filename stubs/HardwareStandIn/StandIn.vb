@@ -4,9 +4,10 @@
 ' 127.0.0.1:23, and the FIFO "panel", each of whose lines it sends unprompted on COM6 (K<code>,
 ' REMOTE, LOCAL, CMD:..., *n, R<n>). Serial lines end in CR both ways. Replies come from the state
 ' built from what the program last sent; the evaluation lock stays on and every unlock code is
-' refused. Settings: the first line of the file standin.<name> in the run folder, else the variable
-' STANDIN_<NAME>: options (the U reply), remaining (lock days), code (unlock reference), model,
-' v (the v reply). Every line in and out is logged to standin.log with its link.
+' refused: the first REMAINING query after a code answers -1. Settings: the first line of the file
+' standin.<name> in the run folder, else the variable STANDIN_<NAME>: options (the U reply),
+' remaining (lock days), code (unlock reference), model, v (the v reply).
+' Every line in and out is logged to standin.log with its link.
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -19,7 +20,7 @@ Module StandIn
     Dim logLock As New Object, sendLock As New Object
     Dim com6 As FileStream
     ' Calibrator state
-    Dim outputOn, manualCJ, powerMode, capsSim, fourWireV As Boolean, negGnd As Boolean = True ' the program starts with the negative tied to ground
+    Dim outputOn, manualCJ, powerMode, capsSim, fourWireV, codeRefused As Boolean, negGnd As Boolean = True ' the program starts with the negative tied to ground
     Dim range As Integer = 1, ohmMode, tcType, adapterMode, adapterRange, vWave, iWave As Integer
     Dim value, freq, cjTemp, pwmOffset, powerCurrent, phase As Decimal, pwmLevel As Decimal = 1.5D
     Dim clockOffset As TimeSpan
@@ -190,9 +191,11 @@ Module StandIn
             Case c = "*IDN?" : Return "STANDIN CALIBRATOR " & Setting("model", "4015") & " VERSION 1.0.0 SERIAL SI000001"
             Case c = "U" : Return Setting("options", New String("1"c, 28))
             Case c = "SYSTEM:UNLOCK:STATUS" : Return "STATUS:2"
-            Case c = "SYSTEM:UNLOCK:REMAINING" : Return "REMAINING:" & Setting("remaining", "30")
+            Case c = "SYSTEM:UNLOCK:REMAINING"
+                If codeRefused Then codeRefused = False : Return "REMAINING:-1"
+                Return "REMAINING:" & Setting("remaining", "30")
             Case c = "SYSTEM:UNLOCK:CODE" : Return "CODE:" & Setting("code", "4A7C19")
-            Case c.StartsWith("SYSTEM:UNLOCK") : Return "UNLOCK:REFUSED"
+            Case c.StartsWith("SYSTEM:UNLOCK") : codeRefused = True : Return "UNLOCK:REFUSED"
             Case c.StartsWith("SYSTEM:SETDATE ") AndAlso c.Length = 25
                 Dim d As Date
                 If Date.TryParseExact(c.Substring(15), "ddMMyyHHmm", inv, DateTimeStyles.None, d) Then clockOffset = d - Now
