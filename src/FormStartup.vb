@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The start-up splash: the version number, a line of status text and five step squares that
-''' Program.Main lights one by one. No message loop runs yet, so each change repaints at once.
+''' Program.Main lights one by one. No message loop runs yet, so each change pumps the messages
+''' itself, as FormMessage does: under Mono the window is mapped and painted only then.
 ''' </summary>
 Public Class FormStartup
     Inherits Form
@@ -39,6 +40,7 @@ Public Class FormStartup
     Public Sub DisplayStartText(ByVal text As String)
         lblStatus.Text = text
         Me.Refresh()
+        Application.DoEvents()
     End Sub
 
     ''' <summary>
@@ -49,5 +51,6 @@ Public Class FormStartup
             squares(i).BackColor = If(i < n, Settings.buttonColour, Settings.LightBlueColour)
         Next
         Me.Refresh()
+        Application.DoEvents()
     End Sub
 End Class

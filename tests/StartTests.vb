@@ -12,5 +12,10 @@ Public Class StartTests
         Assert.Equal(30, Cal.Get_lock_Remaining())
         Dim sent As List(Of String) = Logged(m)
         Assert.Equal(New String() {"*RST", "S1", "*IDN?", "U", "U", "SYSTEM:UNLOCK:STATUS", "SYSTEM:UNLOCK:STATUS", "SYSTEM:UNLOCK:REMAINING"}, sent.ToArray())
+        ' No message loop runs yet: the splash pumps its own messages, or Mono never paints it.
+        Dim splash As New FormStartup, pumped As Boolean
+        splash.Show() : splash.BeginInvoke(Sub() pumped = True)
+        splash.DisplayStartText("Loading Settings...") : splash.Close()
+        Assert.True(pumped)
     End Sub
 End Class
