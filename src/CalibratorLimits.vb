@@ -343,8 +343,8 @@ Public Class CalibratorLimits
             Case unit.Farad : first = 61 : last = 67
             Case unit.CapAct : first = 193 : last = 201 : stp = 2
             Case unit.Henry : first = 76 : last = 83
-            Case unit.PRT, unit.PRT_F : first = 86 : last = 93 : v = If(u = unit.PRT, value, CDec(Thermocouple.FtoC(value)))
-            Case unit.PRTAct : Return 84
+            Case unit.PRT : first = 86 : last = 93 : v = value
+            Case unit.PRTAct, unit.PRT_F : Return 84
             Case unit.TempC, unit.TempF : Return 98
             Case unit.Hertz : Return 96
             Case unit.Percent : Return 97
