@@ -123,11 +123,12 @@ Public Class AdapterTests
     <Fact>
     Public Sub TcMeasureShowsReadingAndSetsTypeColdJunctionUnitsAndOutput()
         Cal.set_range(134)
+        StandInSetting("tc", "-40.25 C,+25.00 C") ' the reading follows the thermocouple
         WithAdapter(Modes.tc_measure,
             Sub(f)
                 ' A status reply still on its way from an earlier test may carry the old range; the form's next poll restores it.
-                Assert.True(WaitFor(Function() Find(f, "LabelMainDigits").Text = "+23.45°C" AndAlso Cal.Range = 134))
-                Assert.Equal("+22.10°C", Find(f, "label_max").Text)
+                Assert.True(WaitFor(Function() Find(f, "LabelMainDigits").Text = "-40.25°C" AndAlso Cal.Range = 134))
+                Assert.Equal("+25.00°C", Find(f, "label_max").Text)
                 Dim m As Long = Mark()
                 Touch(Button(f, "panelAux", "J"))
                 Keys("K32", "K33", "K28", "K36", "K4", "K26", "K26")
@@ -139,6 +140,7 @@ Public Class AdapterTests
                 Assert.Equal(New String() {"p0"}, Logged(m).Where(Function(l) l <> "CHKSTATE?").ToArray())
                 Assert.Equal(12, selectedFunction.GetValue(Nothing))
             End Sub)
+        StandInSetting("tc", Nothing)
         Cal.set_range(1)
     End Sub
 

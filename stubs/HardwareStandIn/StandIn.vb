@@ -6,7 +6,7 @@
 ' built from what the program last sent; the evaluation lock stays on and every unlock code is
 ' refused: the first REMAINING query after a code answers -1. Settings: the first line of the file
 ' standin.<name> in the run folder, else the variable STANDIN_<NAME>: options (the U reply),
-' remaining (lock days), code (unlock reference), model, v (the v reply).
+' remaining (lock days), code (unlock reference), model, v (the v reply), tc (the READ? reply).
 ' Every line in and out is logged to standin.log with its link.
 Imports System.Globalization
 Imports System.IO
@@ -206,7 +206,7 @@ Module StandIn
                 ' environment adapter, else the output in microvolts.
                 Dim counts As Decimal = If(range = 98, 221000D, If(adapterMode = 5, 4968000D, If(adapterMode = 6, 2250000D, Measured() * 1000000D)))
                 Return Setting("v", CLng(counts).ToString())
-            Case c = "READ?" : Return "+23.45 C,+22.10 C"
+            Case c = "READ?" : Return Setting("tc", "+23.45 C,+22.10 C")
             Case c = "Y" OrElse (c.StartsWith("Y") AndAlso IsNum(n))
                 Dim r As Integer = If(c = "Y", range, CInt(Num(n)))
                 Return "CAL" & r & "," & String.Join(",", Factors(r))
