@@ -172,6 +172,8 @@ Public Class MainFormTests
             m = Mark()
             Keys("K32")
             Assert.Equal("r77", Logged(m).First())
+            Keys("K32")
+            Assert.True(WaitFor(Function() f.TextBoxMainDigits.Text = "20.00000mH"), f.TextBoxMainDigits.Text)
             Cal.set_range(87) ' FormFunction's simulated PRT entry
             GetType(Global.Calibrator.Calibrator).GetMethod("setPRTMode", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Cal, New Object() {Global.Calibrator.Calibrator.PRTMode.Simulated})
             ResumeWith(f, -1)

@@ -25,6 +25,10 @@ Module StandIn
     Dim value, freq, cjTemp, pwmOffset, powerCurrent, phase As Decimal, pwmLevel As Decimal = 1.5D
     Dim clockOffset As TimeSpan
     Dim calFactors As New Dictionary(Of Integer, Long())
+    ' Passive ranges show defaultValue × factor / 1e7, so a factor other than 1e7 makes the range
+    ' read its nominal: 0 Ω, 2/5/10 nF, 20/30/50 mH, 0/30/60/200/400/800 °C.
+    Dim nominalFactors As New Dictionary(Of Integer, Long) From {{41, 0}, {62, 20000000}, {63, 50000000}, {64, 100000000},
+        {78, 20000000}, {79, 30000000}, {80, 50000000}, {87, 0}, {88, 30000000}, {89, 60000000}, {91, 20000000}, {92, 40000000}, {93, 80000000}}
     ' Signal generator state
     Dim ssgFreq As Decimal = 1000000000D, ssgPower As Decimal = -20D, ssgRF As Boolean
 
@@ -125,7 +129,8 @@ Module StandIn
     End Function
 
     Function Factors(ByVal r As Integer) As Long()
-        If Not calFactors.ContainsKey(r) Then calFactors(r) = {10000000, 10000000, 10000000, 10000000}
+        Dim f As Long = If(nominalFactors.ContainsKey(r), nominalFactors(r), 10000000)
+        If Not calFactors.ContainsKey(r) Then calFactors(r) = {f, f, f, f}
         Return calFactors(r)
     End Function
 
