@@ -74,6 +74,7 @@ Public Class FunctionTests
         Assert.Equal(21, Cal.Range)
         WaitFor(Function() Logged(m).Contains("CHKSTATE?"))
         Assert.Equal(New String() {"S1", "r21", "CHKSTATE?"}, Logged(m).SkipWhile(Function(l) l = "r1").ToArray()) ' r1 may be logged after the mark
+        Assert.True(WaitFor(Function() Cal.DigitsValue(Global.Calibrator.Calibrator.Digits.Frequency) = 60))
     End Sub
 
     <Fact>

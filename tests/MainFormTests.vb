@@ -125,6 +125,9 @@ Public Class MainFormTests
             Assert.Contains("F60", Logged(m))
             Keys("K14")
             Assert.True(WaitFor(Function() Ctl(f, "labelFreqDigits").Text = "DC"), Ctl(f, "labelFreqDigits").Text)
+            m = Mark()
+            Keys("K16", "K36", "K20", "K47", "K4") ' a status read (K16) on DC gives 0 Hz: 50 V stays DC
+            Assert.Contains("r4", Logged(m))
         Finally
             Close(f)
         End Try

@@ -230,7 +230,10 @@ Module StandIn
             Case c.StartsWith("4WIREV") : fourWireV = c.EndsWith("1")
             Case c.StartsWith("adaptermode") : adapterMode = CInt(Num(c.Substring(11)))
             Case c = "p0" : adapterMode = 0
-            Case (c.StartsWith("r") Or c.StartsWith("R")) AndAlso IsNum(n) : range = CInt(Num(n))
+            Case (c.StartsWith("r") Or c.StartsWith("R")) AndAlso IsNum(n)
+                ' A DC range has no frequency; an AC range entered without one takes 60 Hz.
+                range = CInt(Num(n))
+                If range <= 17 Then freq = 0 Else If range <= 37 And freq = 0 Then freq = 60
             Case c.StartsWith("O") AndAlso IsNum(n) : value = Num(n)
             Case c.StartsWith("o") AndAlso (c.EndsWith("TC") Or c.EndsWith("TF")) AndAlso IsNum(c.Substring(1, c.Length - 3))
                 value = Num(c.Substring(1, c.Length - 3))
