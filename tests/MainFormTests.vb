@@ -125,6 +125,9 @@ Public Class MainFormTests
             Assert.Contains("F60", Logged(m))
             Keys("K14")
             Assert.True(WaitFor(Function() Ctl(f, "labelFreqDigits").Text = "DC"), Ctl(f, "labelFreqDigits").Text)
+            m = Mark()
+            Keys("K16", "K36", "K20", "K47", "K4") ' a status read (K16) on DC gives 0 Hz: 50 V stays DC
+            Assert.Contains("r4", Logged(m))
         Finally
             Close(f)
         End Try
@@ -172,6 +175,8 @@ Public Class MainFormTests
             m = Mark()
             Keys("K32")
             Assert.Equal("r77", Logged(m).First())
+            Keys("K32")
+            Assert.True(WaitFor(Function() f.TextBoxMainDigits.Text = "20.00000mH"), f.TextBoxMainDigits.Text)
             Cal.set_range(87) ' FormFunction's simulated PRT entry
             GetType(Global.Calibrator.Calibrator).GetMethod("setPRTMode", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Cal, New Object() {Global.Calibrator.Calibrator.PRTMode.Simulated})
             ResumeWith(f, -1)
@@ -179,6 +184,9 @@ Public Class MainFormTests
             Touch(f, "panelAux", "500Ω")
             Assert.Equal("PRTRZERO500", Logged(m).First())
             Assert.True(WaitFor(Function() Ctl(f, "Labelmode").Text.Trim().EndsWith("Ro = 500Ω")), Ctl(f, "Labelmode").Text)
+            m = Mark()
+            Keys("K28", "K27", "K28", "K143", "K4")
+            Assert.True(WaitFor(Function() Logged(m).Contains("O212") AndAlso Cal.Range = 84), String.Join(" ", Logged(m)))
             Keys("K32")
         Finally
             Close(f)

@@ -4,9 +4,10 @@
 ' 127.0.0.1:23, and the FIFO "panel", each of whose lines it sends unprompted on COM6 (K<code>,
 ' REMOTE, LOCAL, CMD:..., *n, R<n>). Serial lines end in CR both ways. Replies come from the state
 ' built from what the program last sent; the evaluation lock stays on and every unlock code is
-' refused. Settings: the first line of the file standin.<name> in the run folder, else the variable
-' STANDIN_<NAME>: options (the U reply), remaining (lock days), code (unlock reference), model,
-' v (the v reply). Every line in and out is logged to standin.log with its link.
+' refused: the first REMAINING query after a code answers -1. Settings: the first line of the file
+' standin.<name> in the run folder, else the variable STANDIN_<NAME>: options (the U reply),
+' remaining (lock days), code (unlock reference), model, v (the v reply), tc (the READ? reply).
+' Every line in and out is logged to standin.log with its link.
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -19,11 +20,15 @@ Module StandIn
     Dim logLock As New Object, sendLock As New Object
     Dim com6 As FileStream
     ' Calibrator state
-    Dim outputOn, manualCJ, powerMode, capsSim, fourWireV As Boolean, negGnd As Boolean = True ' the program starts with the negative tied to ground
+    Dim outputOn, manualCJ, powerMode, capsSim, fourWireV, codeRefused As Boolean, negGnd As Boolean = True ' the program starts with the negative tied to ground
     Dim range As Integer = 1, ohmMode, tcType, adapterMode, adapterRange, vWave, iWave As Integer
     Dim value, freq, cjTemp, pwmOffset, powerCurrent, phase As Decimal, pwmLevel As Decimal = 1.5D
     Dim clockOffset As TimeSpan
     Dim calFactors As New Dictionary(Of Integer, Long())
+    ' Passive ranges show defaultValue × factor / 1e7, so a factor other than 1e7 makes the range
+    ' read its nominal: 0 Ω, 2/5/10 nF, 20/30/50 mH, 0/30/60/200/400/800 °C.
+    Dim nominalFactors As New Dictionary(Of Integer, Long) From {{41, 0}, {62, 20000000}, {63, 50000000}, {64, 100000000},
+        {78, 20000000}, {79, 30000000}, {80, 50000000}, {87, 0}, {88, 30000000}, {89, 60000000}, {91, 20000000}, {92, 40000000}, {93, 80000000}}
     ' Signal generator state
     Dim ssgFreq As Decimal = 1000000000D, ssgPower As Decimal = -20D, ssgRF As Boolean
 
@@ -124,7 +129,8 @@ Module StandIn
     End Function
 
     Function Factors(ByVal r As Integer) As Long()
-        If Not calFactors.ContainsKey(r) Then calFactors(r) = {10000000, 10000000, 10000000, 10000000}
+        Dim f As Long = If(nominalFactors.ContainsKey(r), nominalFactors(r), 10000000)
+        If Not calFactors.ContainsKey(r) Then calFactors(r) = {f, f, f, f}
         Return calFactors(r)
     End Function
 
@@ -190,9 +196,11 @@ Module StandIn
             Case c = "*IDN?" : Return "STANDIN CALIBRATOR " & Setting("model", "4015") & " VERSION 1.0.0 SERIAL SI000001"
             Case c = "U" : Return Setting("options", New String("1"c, 28))
             Case c = "SYSTEM:UNLOCK:STATUS" : Return "STATUS:2"
-            Case c = "SYSTEM:UNLOCK:REMAINING" : Return "REMAINING:" & Setting("remaining", "30")
+            Case c = "SYSTEM:UNLOCK:REMAINING"
+                If codeRefused Then codeRefused = False : Return "REMAINING:-1"
+                Return "REMAINING:" & Setting("remaining", "30")
             Case c = "SYSTEM:UNLOCK:CODE" : Return "CODE:" & Setting("code", "4A7C19")
-            Case c.StartsWith("SYSTEM:UNLOCK") : Return "UNLOCK:REFUSED"
+            Case c.StartsWith("SYSTEM:UNLOCK") : codeRefused = True : Return "UNLOCK:REFUSED"
             Case c.StartsWith("SYSTEM:SETDATE ") AndAlso c.Length = 25
                 Dim d As Date
                 If Date.TryParseExact(c.Substring(15), "ddMMyyHHmm", inv, DateTimeStyles.None, d) Then clockOffset = d - Now
@@ -203,7 +211,7 @@ Module StandIn
                 ' environment adapter, else the output in microvolts.
                 Dim counts As Decimal = If(range = 98, 221000D, If(adapterMode = 5, 4968000D, If(adapterMode = 6, 2250000D, Measured() * 1000000D)))
                 Return Setting("v", CLng(counts).ToString())
-            Case c = "READ?" : Return "+23.45 C,+22.10 C"
+            Case c = "READ?" : Return Setting("tc", "+23.45 C,+22.10 C")
             Case c = "Y" OrElse (c.StartsWith("Y") AndAlso IsNum(n))
                 Dim r As Integer = If(c = "Y", range, CInt(Num(n)))
                 Return "CAL" & r & "," & String.Join(",", Factors(r))
@@ -222,7 +230,10 @@ Module StandIn
             Case c.StartsWith("4WIREV") : fourWireV = c.EndsWith("1")
             Case c.StartsWith("adaptermode") : adapterMode = CInt(Num(c.Substring(11)))
             Case c = "p0" : adapterMode = 0
-            Case (c.StartsWith("r") Or c.StartsWith("R")) AndAlso IsNum(n) : range = CInt(Num(n))
+            Case (c.StartsWith("r") Or c.StartsWith("R")) AndAlso IsNum(n)
+                ' A DC range has no frequency; an AC range entered without one takes 60 Hz.
+                range = CInt(Num(n))
+                If range <= 17 Then freq = 0 Else If range <= 37 And freq = 0 Then freq = 60
             Case c.StartsWith("O") AndAlso IsNum(n) : value = Num(n)
             Case c.StartsWith("o") AndAlso (c.EndsWith("TC") Or c.EndsWith("TF")) AndAlso IsNum(c.Substring(1, c.Length - 3))
                 value = Num(c.Substring(1, c.Length - 3))
