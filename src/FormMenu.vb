@@ -682,7 +682,7 @@ Public Class FormMenu
                     End If
 
                     Dim BackupDateStr As String = Format(Now, "yyyyMMdd-HHmmss")
-                    Dim BackupFileName As String = "Backup-" & BackupDateStr
+                    Dim BackupFileName As String = "SSGBackup-" & BackupDateStr
 
                     If System.IO.File.Exists(calFactorPath & "\HFScopeCal" & CalFileExtension) Then
                         Me.LabelUpdate.Text = Me.LabelUpdate.Text & translate("Performing backup of HF Scope Cal") & " :" & calBackupPath & "\" & BackupFileName & calBackupExtension & vbNewLine & vbNewLine
@@ -1756,7 +1756,7 @@ Public Class FormMenu
                     Me.LabelProgBar.Refresh()
 
                     result = calibrator.getCalFactorForRange(i)
-                    If Not result = "" Then sw.WriteLine(result.Substring(3))
+                    If Not result = "" Then sw.Write(result.Substring(3) & vbCrLf)
                 Next
 
                 sw.Close()

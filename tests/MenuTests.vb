@@ -155,7 +155,7 @@ Public Class MenuTests
             Assert.True(WaitFor(Function() boxes.Count > 0, 30000))
             Assert.Contains("Backup Completed Successfully", boxes(0))
             Dim made As String = Directory.GetFiles(NAND & "/CalBackup", "Backup-2*").Except(before).Single()
-            Assert.Equal(201, File.ReadAllLines(made).Length)
+            Assert.Equal(201, File.ReadAllText(made).Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length)
             Assert.True(File.Exists(USB & "/" & Path.GetFileName(made)))
             Assert.Equal(201, Logged(m).Where(Function(l) l.StartsWith("Y")).Count())
             ' Restore the listed file, named as on disk.
@@ -252,6 +252,8 @@ Public Class MenuTests
         Dim exe As Byte() = Enumerable.Range(0, 9000).Select(Function(i) CByte(i Mod 251)).ToArray()
         File.WriteAllBytes(USB & "/Calibrator.exe", exe)
         File.Copy(NAND & "/Languages/deutsch.4000lang", USB & "/deutsch.4000lang", True)
+        File.Copy(NAND & "/CalFactors/HFScopeCal.4000cal", USB & "/HFScopeCal.4000cal", True)
+        Dim before As String() = Directory.CreateDirectory(NAND & "/CalBackup").GetFiles().Select(Function(i) i.FullName).ToArray()
         Dim f As FormMenu = OpenMenu()
         Try
             ' The update waits until the drive is removed.
@@ -265,9 +267,12 @@ Public Class MenuTests
             Assert.Equal(exe, File.ReadAllBytes(NAND & "/Update/Calibrator.exe"))
             Assert.True(File.Exists(NAND & "/Languages/deutsch.4000lang"))
             Assert.Empty(boxes)
+            Dim saved As String = Directory.GetFiles(NAND & "/CalBackup").Except(before).Single()
+            Assert.StartsWith("SSGBackup-", Path.GetFileName(saved))
+            File.Delete(saved)
         Finally
             Rig.Setting("Stored_Passcode") = 0L
-            File.Delete(USB & "/deutsch.4000lang") : File.Delete(NAND & "/Update/Calibrator.exe")
+            File.Delete(USB & "/deutsch.4000lang") : File.Delete(NAND & "/Update/Calibrator.exe") : File.Delete(USB & "/HFScopeCal.4000cal")
             f.Close()
         End Try
     End Sub
