@@ -77,19 +77,19 @@ Partial Public Class FormMeasure
             Settings.enable_measure = False
             DisplayFinish()                      'Default to results display
             DisplayMenu()
-            'Show the DMM readback screen after consulting the DMM software version with another screen displayed
-            If procedure.MeasurePresent = True Then
-                ' The search page and Show/DoEvents run before detection so the prompt is painted
-                ' before the blocking wait. Any softkey pressed on this page closes the form.
-                SetMenuPage(menuPages.dmm_search)
-                Me.Show()
-                Application.DoEvents()
-                detect_dmm_com_7()
-                dmm_init()
-                DisplayMenu()
-            End If
         Else
             DisplayFinish()                      'Default to results display
+        End If
+        'Show the DMM readback screen after consulting the DMM software version with another screen displayed
+        If procedure.MeasurePresent = True Then
+            ' The search page and Show/DoEvents run before detection so the prompt is painted
+            ' before the blocking wait. Any softkey pressed on this page closes the form.
+            SetMenuPage(menuPages.dmm_search)
+            Me.Show()
+            Application.DoEvents()
+            detect_dmm_com_7()
+            dmm_init()
+            If IsProcedure Then DisplayMenu() Else DisplayFinish()
         End If
         Me.Show()
         Me.Refresh()

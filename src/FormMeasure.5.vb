@@ -521,10 +521,11 @@ Partial Public Class FormMeasure
 
     Private Sub FormProcedure_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         Try
-            ' Handlers are detached before the port is closed, so no serial event reaches the form
-            ' after it has closed.
+            ' Handlers are detached and the readback timer (made outside components) stopped before
+            ' the port is closed, so no serial event or reading reaches the form after it has closed.
             RemoveHandler serialInput.UpdateEvent, AddressOf HandleSerialInputEvent
             RemoveHandler serialInput_dmm.UpdateEvent, AddressOf HandleSerialInputEvent_dmm
+            TimerReadback.Enabled = False
             If Not dmm_port Is Nothing Then
                 If dmm_port.IsOpen Then
                     dmm_port.Close()

@@ -637,7 +637,7 @@ Partial Public Class FormMeasure
 
                     procedure.next()
 
-                    run_measure_initialisation()
+                    run_procedure()
 
                 Else
 

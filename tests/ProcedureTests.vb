@@ -187,9 +187,11 @@ Public Class ProcedureTests
         Dim m As Long = Mark()
         Dim fm As FormMeasure = Measure(p, "PROCEDURE")
         Panel("K4")
-        Assert.True(WaitFor(Function() Status(fm) = "TEST 2 OF 2", 40000))
+        Assert.True(WaitFor(Function() Status(fm) = "TEST 2 OF 3", 40000))
         WaitFor(Function() Logged(m).Contains("O10"))
+        Assert.True(WaitFor(Function() Logged(m).Contains("O5"), 40000))   ' test 3 starts as a meter test
         fm.Close()
+        Assert.False(fm.TimerReadback.Enabled)                              ' a closed form reads no more
         Dim sent As List(Of String) = Logged(m)
         Assert.Equal(New String() {"O1", "S0"}, sent.Where(Function(l) l = "O1" OrElse l = "S0").Take(2).ToArray())
         Assert.Contains("r3", sent)
@@ -278,7 +280,8 @@ Public Class ProcedureTests
 
     <Fact>
     Public Sub StoredCalibrationOpensOnItsSummaryAndReRuns()
-        Temp(CStr(Setting("DataFlashPath")) & "\[000077] hpr stored.4000cal", TestLine(0, "1", 1, "2", 2, "1", 3, "1", 4, "5V DC", 5, "5", 8, "0.01", 9, "5.009", 18, "4", 19, "4", 24, "10", 31, "1"))
+        Temp(CStr(Setting("DataFlashPath")) & "\[000077] hpr stored.4000cal", TestLine(0, "1", 1, "2", 2, "1", 3, "1", 4, "5V DC", 5, "5", 8, "0.01", 9, "5.009", 18, "4", 19, "4", 24, "10", 31, "1"),
+             TestLine(0, "2", 1, "3", 2, "1", 3, "0", 4, "1V DC", 5, "1", 8, "0.01", 14, "1", 18, "4", 19, "4", 24, "10", 26, "5", 32, "UUT:r2/O1V/S0"))
         Dim p As Object = Choose(OpenList(False), "[000077] hpr stored")
         Assert.Equal(56, CInt(Setting("selected_function")))
         Assert.Equal("[000077]", CStr(p.certnumber))
@@ -288,7 +291,9 @@ Public Class ProcedureTests
         Dim m As Long = Mark()
         Panel("K25")
         WaitFor(Function() Logged(m).Any(Function(l) l.StartsWith("O5")))
-        Assert.Equal("TEST 1 OF 1", Status(fm))
+        Assert.Equal("TEST 1 OF 2", Status(fm))
+        Panel("K26")
+        Assert.True(WaitFor(Function() Logged(m, "COM7 <").Contains("READ?"), 10000))
         fm.Close()
     End Sub
 
