@@ -75,11 +75,11 @@ Partial Public Class FormCalibration
                         If CStr(e.value) <> "" Then
                             LabelMeasured.Text = e.value
                             LabelWizMeasured.Text = e.value
-                            ' A value ending in a digit has no units, so the nominal's units are
-                            ' appended so Convert_To_Base reads it in the same scale.
+                            ' A value ending in a digit has no units, so the nominal's units, less the
+                            ' simulated "a", are appended so Convert_To_Base reads it in the same scale.
                             If NumConv.IsNumeric(NumConv.Right(LabelWizMeasured.Text, 1)) Then
-                                LabelWizMeasured.Text = LabelWizMeasured.Text & NumConv.ExtractUnits(labelNominal.Text)
-                                LabelMeasured.Text = LabelMeasured.Text & NumConv.ExtractUnits(labelNominal.Text)
+                                LabelWizMeasured.Text = LabelWizMeasured.Text & NumConv.ExtractUnits(labelNominal.Text).TrimEnd("a"c)
+                                LabelMeasured.Text = LabelMeasured.Text & NumConv.ExtractUnits(labelNominal.Text).TrimEnd("a"c)
                                 LabelWizMeasured.Refresh()
                                 LabelMeasured.Refresh()
                             End If

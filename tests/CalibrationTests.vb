@@ -124,6 +124,9 @@ Public Class CalibrationTests
         m = Mark()
         Keys("K25")
         Assert.Contains("O10", Logged(m))
+        m = Mark()
+        Reading("10.02")                             ' a bare reading on the µF range
+        Assert.Contains("a2", Logged(m))
     End Sub
 
     <Fact>
