@@ -32,7 +32,7 @@ lib "$BUILD/ptyshim.so" "$ROOT/stubs/ptyshim.c"
 
 # The USB drive and the network update share (Settings.networkUpdatePath under MONO_IOMAP) are
 # folders on this machine.
-mkdir -p /NANDFlash/Settings /USBDisk /updates.example/c/SoftwareDev/Calibrator/Calibrator/bin/Release
+mkdir -p /NANDFlash/Settings /NANDFlash/CalBackup /USBDisk /updates.example/c/SoftwareDev/Calibrator/Calibrator/bin/Release
 [ -d "$ROOT/data/NANDFlash" ] && cp -rn "$ROOT/data/NANDFlash/." /NANDFlash/ 2>/dev/null
 [ -s /NANDFlash/Settings/signal_generator_address.dat ] || echo 127.0.0.1 >/NANDFlash/Settings/signal_generator_address.dat
 
