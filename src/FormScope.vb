@@ -1264,15 +1264,10 @@ Public Class FormScope
                 labelKeyInput.Text = CStr(e.value)
                 PanelKeyInput.Visible = (labelKeyInput.Text <> "")
             ElseIf e.type = SerialInputEventArgs.EventType.Value Then
-                ' The power field takes dBm within the generator's limits, as its knob does. On range
-                ' 119 a frequency typed with a prefix is read here, as SetOutputValue reads MHz.
+                ' The power field takes dBm within the generator's limits, as its knob does.
                 If CStr(e.value) = "" Then
                 ElseIf d = calibrator.Digits.ScopePower Then
                     If CalibratorLimits.SSG_isPowerInRange(CDec(e.value), calibrator.MainDigits.number) Then calibrator.ScopePowerDigits.number = CDec(e.value)
-                ElseIf calibrator.Range = 119 AndAlso Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) Then
-                    Dim hz As Decimal = Math.Round(NumConv.Convert_To_Base(CStr(e.value).Replace("Hz", "")))
-                    calibrator.SetInputErrorState(Not CalibratorLimits.SSG_isFreqInRange(hz))
-                    If CalibratorLimits.SSG_isFreqInRange(hz) Then calibrator.MainDigits.number = hz
                 Else
                     SetOutputValue(CStr(e.value))
                 End If
@@ -1377,10 +1372,10 @@ Public Class FormScope
                 MenuButton(0)
 
                 Dim RemovalLength As Integer = Len(NumConv.ExtractUnits(OPVal))
-                ' The button text is assumed to be in MHz. With units "MHz" removed, "2000MHz"
-                ' becomes 2000 × 1,000,000 = 2,000,000,000 Hz. A frequency out of range sets the
+                ' A bare number is in MHz; a prefix is read as typed, so "2000MHz" and "2G" are
+                ' both 2,000,000,000 Hz and "500kHz" is 500,000 Hz. A frequency out of range sets the
                 ' input error state and leaves the value unchanged.
-                Dim NewFreq As Decimal = CType(NumConv.Left(OPVal, Len(OPVal) - RemovalLength), Decimal) * 1000000
+                Dim NewFreq As Decimal = If(RemovalLength = 0, CDec(OPVal) * 1000000, Math.Round(NumConv.Convert_To_Base(OPVal.Replace("Hz", ""))))
 
                 If CalibratorLimits.SSG_isFreqInRange(NewFreq) Then
                     calibrator.MainDigits.number = NewFreq
