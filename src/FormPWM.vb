@@ -720,7 +720,7 @@ Partial Public Class FormPWM
         ' A value ending in a digit or a prefix has no units, so the unit of the focused field is
         ' appended.
         If CStr(e.value) <> "" Then
-          If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) AndAlso Not "nμmkMG".Contains(NumConv.Right(CStr(e.value), 1)) Then unit = ""
+          If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) AndAlso Not Formatting.prefixes.Contains(NumConv.Right(CStr(e.value), 1)) Then unit = ""
           calibrator.setValue(CStr(e.value) & unit, True, False)
         End If
         UpdateNumberDisplay()

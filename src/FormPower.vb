@@ -635,7 +635,7 @@ Public Class FormPower
                 ' A value ending in a digit or a prefix has no units, so it goes to the field with
                 ' the focus.
                 If CStr(e.value) <> "" Then
-                    If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) AndAlso Not "nμmkMG".Contains(NumConv.Right(CStr(e.value), 1)) Then
+                    If Not NumConv.IsNumeric(NumConv.Right(CStr(e.value), 1)) AndAlso Not Formatting.prefixes.Contains(NumConv.Right(CStr(e.value), 1)) Then
                         calibrator.setValue(CStr(e.value), True, False)
                     ElseIf d = Calibrator.Digits.PowerPhase Then
                         calibrator.setPowerPhase(CDec(e.value))
