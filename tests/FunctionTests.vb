@@ -10,8 +10,8 @@ Public Class FunctionTests
     End Function
 
     ''' <summary>Calls a Friend or Protected member, as the program's own code does.</summary>
-    Private Shared Sub Invoke(ByVal o As Object, ByVal name As String, ByVal arg As Object)
-        o.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(o, New Object() {arg})
+    Private Shared Sub Invoke(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object)
+        o.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(o, args)
     End Sub
 
     ''' <summary>Reads or writes a shared field of the program's Friend Settings module.</summary>
@@ -107,7 +107,7 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub PowerFieldsTypedOnTheKeypadAndExit()
-        Cal.GetType().GetMethod("setPowerMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True, False})
+        Invoke(Cal, "setPowerMode", True, False)
         Dim m As Long = Mark()
         Dim closed As Boolean = Run(New FormPower(Cal, serialInput), Sub(f)
             Dim h As FormPower = CType(f, FormPower)
@@ -133,7 +133,7 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub PWMFieldsTypedOnTheKeypadAndExit()
-        Cal.GetType().GetMethod("setPWMMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Invoke(Cal, "setPWMMode", True)
         Dim m As Long = Mark()
         Dim closed As Boolean = Run(New FormPWM(Cal, serialInput), Sub(f)
             Dim h As FormPWM = CType(f, FormPWM)
@@ -160,7 +160,7 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub ScopeAmplitudeImpedanceWaveformTimebaseAndBack()
-        Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Invoke(Cal, "setScopeMode", True)
         Dim m As Long = Mark()
         Dim closed As Boolean = Run(New FormScope(Cal, serialInput), Sub(f)
             Dim h As FormScope = CType(f, FormScope)
@@ -190,7 +190,7 @@ Public Class FunctionTests
     <Fact>
     Public Sub ScopeHighBandwidthDrivesTheSignalGenerator()
         Try
-            Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+            Invoke(Cal, "setScopeMode", True)
             Dim m As Long = Mark()
             Run(New FormScope(Cal, serialInput), Sub(f)
                 Dim h As FormScope = CType(f, FormScope)
@@ -284,11 +284,11 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub HelpOnScopePowerAndPwmOpensTheirDiagram()
-        Cal.GetType().GetMethod("setPWMMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Invoke(Cal, "setPWMMode", True)
         Run(New FormPWM(Cal, serialInput), Sub(f) Assert.Equal("Pulse Width Modulation / Duty Cycle Connection Diagram | connections_pwm", Help(f)))
-        Cal.GetType().GetMethod("setScopeMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True})
+        Invoke(Cal, "setScopeMode", True)
         Run(New FormScope(Cal, serialInput), Sub(f) Assert.Equal("Connection Help Image Not Available | connections_EA3025A", Help(f)))
-        Cal.GetType().GetMethod("setPowerMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True, False})
+        Invoke(Cal, "setPowerMode", True, False)
         Run(New FormPower(Cal, serialInput), Sub(f) Assert.Equal("Connection Help Image Not Available | connections_EA3025A", Help(f)))
         Cal.reset()
         Setting("selected_function") = -1
@@ -296,7 +296,7 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub PowerCoilButtonsAppearWithACoilCurrentAndSwitchTheCoil()
-        Cal.GetType().GetMethod("setPowerMode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Cal, New Object() {True, False})
+        Invoke(Cal, "setPowerMode", True, False)
         Dim m As Long = Mark()
         ' The 60 A entry asks whether to use an EA002 coil; the timer answers Yes.
         Dim answer As New System.Windows.Forms.Timer With {.Interval = 200}
