@@ -1530,6 +1530,9 @@ Public Class Calibrator
                 ' number is in engineering format; the letters after its last digit are dropped
                 new_value = Decimal.Parse(s.Substring(0, s.LastIndexOfAny("0123456789".ToCharArray) + 1), Globalization.NumberStyles.Any)
             End If
+            ' A °F value on a PRT range is taken in °C, the scale the PRT ranges take and show, and
+            ' rounded as a °C entry is.
+            If new_unit = CalibratorLimits.unit.PRT_F Then new_value = System.Math.Round(CDec(Thermocouple.FtoC(new_value)), CalibratorLimits.dpForRange(current_range))
             ' A value in the current range's unit and display prefix is rounded to that range's
             ' decimal places, so 1.23456 on a 4-place range becomes 1.2346. Any other value is
             ' left whole for the range or field it goes to.

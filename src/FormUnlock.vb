@@ -134,6 +134,7 @@ Public Class FormUnlock
                         ShowAutoCloseMessage(translate("Please enter an unlock code"), 1, True, False)
                     Else
                         calibratorDevice.Send_Lock_Code(Me.labelCode.Text)
+                        serialInputSource.clear_keypad_buffer() ' the soft key, unlike Enter, leaves the code in the keypad buffer
                         ' Status and remaining days are queried only after the reset, so the
                         ' checks below follow the code just sent.
                         calibratorDevice.reset()

@@ -186,7 +186,7 @@ Public Class MainFormTests
             Assert.True(WaitFor(Function() Ctl(f, "Labelmode").Text.Trim().EndsWith("Ro = 500Ω")), Ctl(f, "Labelmode").Text)
             m = Mark()
             Keys("K28", "K27", "K28", "K143", "K4")
-            Assert.True(WaitFor(Function() Logged(m).Contains("O212") AndAlso Cal.Range = 84), String.Join(" ", Logged(m)))
+            Assert.True(WaitFor(Function() Logged(m).Contains("O100") AndAlso Cal.Range = 84), String.Join(" ", Logged(m)))
             Keys("K32")
         Finally
             Close(f)

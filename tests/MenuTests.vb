@@ -331,13 +331,15 @@ Public Class MenuTests
         Try
             Assert.True(u.Controls.Find("panelButtons", True)(0).Controls.Cast(Of Control).Any(Function(b) b.Visible AndAlso b.Text = "CANCEL"))
             Dim m As Long = Mark()
-            Keys("123", "K4")
+            Keys("123", "K34") ' the UNLOCK soft key
             ' The refused code reads as refused (REMAINING -1 once), and the lock screen stays.
             Assert.True(WaitFor(Function() boxes.Any(Function(b) b.StartsWith("Calibrator was not unlocked")), 25000))
             Assert.False(uClosed)
             Assert.Contains("UNLOCK:REFUSED", Logged(m, "COM6 >"))
             Assert.Contains("SYSTEM:UNLOCK 123", Logged(m))
             Assert.True(Cal.Get_lock_Status())
+            Keys("4") ' the next code starts from nothing
+            Assert.True(WaitFor(Function() u.Controls.Find("labelCode", True)(0).Text = "4"), u.Controls.Find("labelCode", True)(0).Text)
         Finally
             u.Close()
         End Try
