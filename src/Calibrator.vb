@@ -415,8 +415,8 @@ Public Class Calibrator
     Public Sub reset()
 
         send_reset()
-        calibrator_has_reset = True
         set_start_state()
+        calibrator_has_reset = True
 
     End Sub
 
@@ -2455,7 +2455,7 @@ Public Class Calibrator
                 End If
 
                 If CalibratorLimits.isScopeAmplitude(new_range) Then
-                    If CalibratorLimits.isLVScopeAmplitude(current_range) And CalibratorLimits.isHVScopeAmplitude(current_range) Then
+                    If CalibratorLimits.isLVScopeAmplitude(current_range) And CalibratorLimits.isHVScopeAmplitude(new_range) Then
                         If Not (current_range = new_range) Then
                             turn_output_off(False)
                         End If
@@ -2686,7 +2686,7 @@ Public Class Calibrator
 
         calibratorPort.send_string("S1")
 
-        If ForceState = True Then outputOnState = ForceState
+        If ForceState = True Then outputOnState = False
 
     End Sub
 
@@ -2901,13 +2901,13 @@ Public Class Calibrator
         Select Case value
             Case Is < 0.101D
                 calibratorPort.send_string("p17326080")
-                workstation_insulation_v_range = WorkstationInsVoltRange.InsVolt_50V
+                workstationVoltageRange = workstationVoltMeasureRange.VMeas_100mV
             Case Is < 1.01D
                 calibratorPort.send_string("p17317888")
-                workstation_insulation_v_range = WorkstationInsVoltRange.InsVolt_100V
+                workstationVoltageRange = workstationVoltMeasureRange.VMeas_1V
             Case Else
                 calibratorPort.send_string("p17309696")
-                workstation_insulation_v_range = WorkstationInsVoltRange.InsVolt_250V
+                workstationVoltageRange = workstationVoltMeasureRange.VMeas_30V
 
         End Select
 
@@ -3065,6 +3065,7 @@ Public Class Calibrator
         Try
             ' Opens TCP to port 23 of signalGeneratorIPAddress with a 1 s receive timeout.
             ' SSG_Socket_Open is set only after Connect succeeds, and failures are silent.
+            If SocketClient IsNot Nothing Then SocketClient.Close()
             SocketClient = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             SocketClient.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReceiveTimeout, 1000)
             remoteIPAddress = Settings.signalGeneratorIPAddress
@@ -3073,6 +3074,8 @@ Public Class Calibrator
             SSG_Socket_Open = True
 
         Catch ex As Exception
+            If SocketClient IsNot Nothing Then SocketClient.Close()
+            SSG_Socket_Open = False
         End Try
 
     End Sub
@@ -3888,7 +3891,7 @@ Public Class Calibrator
             PWMOffset.number = 0
             PWMOffsetPolarity = False
         Else
-            Calibrator_Mode = CalibratorMode.PWM
+            Calibrator_Mode = CalibratorMode.Std
             set_range(97)
             MainDigits.number = 50
             current_range = 97
