@@ -139,7 +139,7 @@ Public Class DisplayNumber
                         ' When the cursor lies outside the current format, for example after
                         ' moving to a range with fewer digits, formatting also resets
                         ' highlight_pos to 1.
-                        sb = sb.Insert(MAXDIGITS(range) - 1, "&")
+                        sb = sb.Insert(MAXDIGITS(range) - decimalPlaces(range) - 1, "&")
                         highlight_pos = 1
                     End If
                 End If
@@ -195,7 +195,7 @@ Public Class DisplayNumber
                     If insert_amt >= 0 AndAlso insert_amt < sb.Length Then
                         sb = sb.Insert(insert_amt, "&")
                     Else
-                        sb = sb.Insert(MAXDIGITS(range) - 1, "&")
+                        sb = sb.Insert(MAXDIGITS(range) - decimalPlaces(range) - 1, "&")
                         highlight_pos = 1
                     End If
                 End If
@@ -242,6 +242,6 @@ Public Class DisplayNumber
         If Settings.coil_turns > 0 Then
             value = value / Settings.coil_turns
         End If
-        Return value.ToString
+        Return value.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
 End Class

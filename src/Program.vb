@@ -37,6 +37,12 @@ NotInheritable Class Program
 
     Public Shared Sub Main()
         Try
+            ' Numbers sent to the instruments and read from them use "." as the decimal point, as
+            ' the keypad does, on every thread and whatever the culture's own number format.
+            Dim numberCulture As Globalization.CultureInfo = CType(Globalization.CultureInfo.CurrentCulture.Clone(), Globalization.CultureInfo)
+            numberCulture.NumberFormat = Globalization.CultureInfo.InvariantCulture.NumberFormat
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = numberCulture
+            Threading.Thread.CurrentThread.CurrentCulture = numberCulture
             ' Holds the backlight device "BKL1:" at D1 while the program runs. The handle is
             ' released only after the main form closes.
             Dim hstate As IntPtr = SetPowerRequirement("BKL1:", CInt(CEDEVICE_POWER_STATE.D1), 1, IntPtr.Zero, 0)
