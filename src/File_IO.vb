@@ -181,7 +181,7 @@ System.Globalization.CultureInfo.CurrentCulture.TextInfo
         
         Try
             translate = ""
-            If Settings.selected_language <> "" And LCase(Settings.selected_language) <> "english" Then
+            If Settings.selected_language <> "" And LCase(Settings.selected_language) <> "english" And Settings.TranslationData IsNot Nothing Then
                 num_languages = UBound(Settings.TranslationData)
                 If num_languages > 0 Then
                     For count = 0 To num_languages - 1
