@@ -157,7 +157,7 @@ Partial Public Class FormAdapterMeasure
             If InStr(adapterReading, ",") > 0 Then
                 If isTCMeasureRange(calibrator.Range) Then
                     CJReading = Mid(adapterReading, (InStr(adapterReading, ",") + 1), Len(adapterReading))
-                    CJReading.Replace("?", "°")
+                    CJReading = CJReading.Replace("?", "°")
                     CJValue = Val(CJReading)
                 End If
 
