@@ -147,8 +147,9 @@ Partial Public Class FormAdapterMeasure
             Loop
 
             adapterValue = Val(adapterReading)
-            ' The sign is discarded, so every value below is displayed as a magnitude.
-            adapterValue = Math.Abs(adapterValue)
+            ' Readings other than thermocouple readings are shown as a magnitude, as in
+            ' GetAdapterReading. Thermocouple temperatures keep their sign.
+            If Not CalibratorLimits.isTCMeasureRange(calibrator.Range) Then adapterValue = Math.Abs(adapterValue)
 
             If CalibratorLimits.isTCMeasureRange(calibrator.Range) Then
                 AdapterNumberFormat = "###0.00"
@@ -560,12 +561,6 @@ Partial Public Class FormAdapterMeasure
                     value1 = calibrator.read_calibrator("v")
                     value2 += value1
                     Me.LabelAValue.Text = value1
-                End If
-
-                If Me.Labelmode.ForeColor = Color.White Then
-                    Me.Labelmode.ForeColor = Color.DarkGray
-                Else
-                    Me.Labelmode.ForeColor = Color.White
                 End If
 
                 If Me.Labelmode.ForeColor = Color.White Then
