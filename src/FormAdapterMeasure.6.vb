@@ -138,8 +138,14 @@ Partial Public Class FormAdapterMeasure
             End If
 
         Catch ex As Exception
-
-
+            Try
+                calibrator.turn_output_off(False)
+            Catch
+            End Try
+            menuButtons(3).ForeColor = Color.White
+            panel_op_res.Visible = False
+            ReadingTimer.Enabled = True
+            FormMessage.ShowAutoCloseMessage("A problem occurred during the output resistance test", 3.0, True, False)
         End Try
 
     End Sub
@@ -335,10 +341,16 @@ Partial Public Class FormAdapterMeasure
                 End If
             End If
 
-            ' This text is only ever set here, never cleared. Whether it shows is decided by the
+            ' This text is only ever set here. Whether it shows is decided by the
             ' combined status check below.
             If calibrator.stateInputError = True Then
                 LabelOutputEvent.Text = translate("MIN/MAX RANGE")
+            ElseIf calibrator.stateOverTemp = True Then
+                LabelOutputEvent.Text = translate("OVER TEMPERATURE")
+            ElseIf calibrator.stateOverLoad = True Then
+                LabelOutputEvent.Text = translate("VOLTAGE OVERLOAD")
+            Else
+                LabelOutputEvent.Text = ""
             End If
 
             ' set or clear hi voltage symbol
