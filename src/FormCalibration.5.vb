@@ -74,6 +74,8 @@ Partial Public Class FormCalibration
     End Sub
 
     Private Sub listBoxRanges_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listBoxRanges.SelectedIndexChanged
+        ' Clearing the range list gives index -1, and that event is ignored.
+        If listBoxRanges.SelectedIndex < 0 Then Exit Sub
 
         ' This must stay in step with the step-2 range list built for Simulated Cap.
         If listBoxFunctions.SelectedItem.ToString = "Simulated Cap" Then        'Simulated Capacitance

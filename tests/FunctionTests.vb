@@ -220,6 +220,8 @@ Public Class FunctionTests
 
     <Fact>
     Public Sub FunctionMenuCurrentCapacitanceFrequencyInductanceAndPwmEntries()
+        Calibrator.caps_Mode = Calibrator.CapsMode.Passive
+        Cal.set_range(61) ' sends I0: an earlier test may leave the calibrator in simulated capacitance
         Cal.set_range(1)
         Setting("selected_function") = -1
         Dim m As Long = Mark()
