@@ -25,7 +25,8 @@ Partial Class FormDataInput
     End Sub
 
     Private Sub InitializeComponent()
-        Me.timer1 = New System.Windows.Forms.Timer
+        Me.components = New System.ComponentModel.Container
+        Me.timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.PanelButton = New System.Windows.Forms.Panel
         Me.LabelUpdate4 = New System.Windows.Forms.Label
         Me.LabelUpdate3 = New System.Windows.Forms.Label
