@@ -14,6 +14,7 @@ Public Class FormFunction
     Private Selected_Menu_Index As Integer = 1
     Private Max_Menu_Index As Integer = 11
     Private runOnCloseCallback As voidDelegate
+    Private entryFont As Font
     Public menuPage As menuPages
 
     Public Sub New(ByVal calibrator As Calibrator, ByVal serialInput As SerialInput, Optional ByVal ShowAdapters As Boolean = False)
@@ -250,9 +251,9 @@ Public Class FormFunction
                         ' Any language other than English or unset switches the entry labels to 12
                         ' pt regular; the designer default is 16 pt bold. The font is only ever
                         ' set here, so it stays for later pages.
-                        Dim f As New Font("Meiryo", 12, FontStyle.Regular)
                         If Not selected_language = "" And Not LCase(selected_language) = "english" Then
-                            x.Font = f
+                            If entryFont Is Nothing Then entryFont = New Font("Meiryo", 12, FontStyle.Regular)
+                            x.Font = entryFont
                         End If
                         ' The page enum value is used directly as the row of MenuItemArray, and
                         ' Label1 to Label11 read columns 0 to 10. The menuPages values and the row
@@ -320,8 +321,15 @@ Public Class FormFunction
         End If
 
         ' The soft keys are rebuilt from scratch on every page change, so old buttons and their
-        ' handlers are removed first.
+        ' handlers are removed first and then disposed.
+        Dim oldButtons(panelButtons.Controls.Count - 1) As Control
+        panelButtons.Controls.CopyTo(oldButtons, 0)
         panelButtons.Controls.Clear()
+        If Me.IsHandleCreated Then
+            Me.BeginInvoke(New Action(Of Control())(AddressOf DisposeControls), New Object() {oldButtons})
+        Else
+            DisposeControls(oldButtons)
+        End If
 
         Dim MenuText() As String = _
             {translate("Functions"), _
@@ -356,6 +364,12 @@ Public Class FormFunction
             panelButtons.Controls.Add(x)
         Next
 
+    End Sub
+
+    Private Sub DisposeControls(ByVal oldControls As Control())
+        For Each c As Control In oldControls
+            c.Dispose()
+        Next
     End Sub
 
     ' Returns true if still on options menu, false if closing
