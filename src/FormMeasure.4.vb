@@ -11,9 +11,9 @@ Partial Public Class FormMeasure
 
 
     Private Sub run_measure_initialisation()
-        ' Any failing step is skipped, so the counters and modes below are still reset even if the
-        ' meter or calibrator call fails.
-        On Error Resume Next
+        ' A failing step stops the initialisation, so measurement is not started with the meter
+        ' or calibrator wrongly set.
+        On Error GoTo InitError
         If procedure.CurrentItem Is Nothing Then Exit Sub
         SetMenuPage(FormMeasure.menuPages.Measure)
         LabelFormulaInfo.Visible = False
@@ -93,6 +93,11 @@ Partial Public Class FormMeasure
         CheckShowPrompt()
         ' Set last, so the first reading sees freshly reset counters.
         Settings.enable_measure = True
+        Exit Sub
+
+InitError:
+        Settings.enable_measure = False
+        FormMessage.ShowMessage(File_io.translate("Measurement Initialisation Error") & " " & Err.Description)
 
     End Sub
 
@@ -262,10 +267,12 @@ Partial Public Class FormMeasure
             End If
 
             '=============================================================================================================
-            previousReading = latestReading
-            ' This history shift follows SampleCount, not StabilityCount.
-            If SampleCount >= 2 Then StabilityLastPerSpec2 = StabilityLastPerSpec
-            If SampleCount >= 1 Then StabilityLastPerSpec = StabilityPerSpec
+            If procedure.CurrentItem.testStability <> "A" Then
+                previousReading = latestReading
+                ' This history shift follows SampleCount, not StabilityCount.
+                If SampleCount >= 2 Then StabilityLastPerSpec2 = StabilityLastPerSpec
+                If SampleCount >= 1 Then StabilityLastPerSpec = StabilityPerSpec
+            End If
             LabelReading.Text = File_io.translate("Measurement Stabilising") & "..."
             If Last_Stability Then
                 LabelStability.Text = ""
