@@ -82,7 +82,7 @@ Partial Public Class FormMeasure
         Else
             labelOutputState.Text = File_io.translate("STANDBY")
             labelOutputState.BackColor = Color.Red
-            labelOutputState.Text = File_io.translate("OUTPUT ON")
+            labelOutputState.Text = File_io.translate("STANDBY")
             labelOutputState.Refresh()
         End If
         If procedure.CurrentItem.testType = ProcedureItem.TestTypes.test_measure Then
@@ -635,7 +635,7 @@ Partial Public Class FormMeasure
         Dim lineno As Integer
 
         For lineno = 0 To procedure.maxItems - 1
-            If lineno <> DGName.CurrentRowIndex Then
+            If lineno <> Line Then
                 DGName.UnSelect(lineno)
             Else
                 DGName.Select(lineno)
@@ -643,7 +643,7 @@ Partial Public Class FormMeasure
         Next
 
         ' The procedure is indexed from 1 while grid rows start at 0, hence the + 1.
-        LabelSelectedTest.Text = File_io.translate("Selected Test") & " : " & procedure(DataGridReview.CurrentRowIndex + 1).Test.ToString & " - " & procedure(DataGridReview.CurrentRowIndex + 1).testTitle
+        LabelSelectedTest.Text = File_io.translate("Selected Test") & " : " & procedure(Line + 1).Test.ToString & " - " & procedure(Line + 1).testTitle
 
     End Sub
 
