@@ -104,7 +104,7 @@ Partial Public Class FormMeasure
                 End If
 
                 i += 1
-            Loop While VARRAY(i) <> ""
+            Loop While i <= UBound(VARRAY) AndAlso VARRAY(i) <> ""
 
             ' Values are combined strictly left to right with no operator precedence: with X = 3,
             ' "X*2+1" gives 7 but "1+X*2" gives (1+3)*2 = 8.
@@ -283,9 +283,10 @@ Partial Public Class FormMeasure
                 Application.DoEvents()
                 dmm_read = Settings.over_range
             Else
-                ' The string is converted to Decimal implicitly. If that fails, the assignment is
-                ' skipped and 0 is returned, as it is when measuring is disabled.
-                dmm_read = dmm_input
+                ' The string is converted to Decimal implicitly. If the read or the conversion
+                ' fails, the over-range value is kept. 0 is returned when measuring is disabled.
+                dmm_read = Settings.over_range
+                If dmm_input IsNot Nothing Then dmm_read = dmm_input
             End If
         End If
     End Function
@@ -720,7 +721,7 @@ Partial Public Class FormMeasure
                             If procedure.CurrentItem.testNominal >= 0 And CDbl(procedure.CurrentItem.testNominal) < (CDbl(CalibratorLimits.Cal_rangeFullScale(calibrator.Range, False, 1)) * 0.25) Then 'testing DC zero as x0.25 FS
                                 cal_pt_index = 2
                                 cal_pt = File_io.translate("DC Zero")
-                            ElseIf CDbl(procedure.CurrentItem.testNominal) > (CDbl(CalibratorLimits.Cal_rangeFullScale(calibrator.Range, False, 1)) * 0.25) Then 'testing DC full scale at x0.25 FS
+                            ElseIf CDbl(procedure.CurrentItem.testNominal) >= (CDbl(CalibratorLimits.Cal_rangeFullScale(calibrator.Range, False, 1)) * 0.25) Then 'testing DC full scale at x0.25 FS
                                 ' Simulated resistance uses its own full-scale point 3 instead of
                                 ' 0.
                                 If CalibratorLimits.isResistanceRange(calibrator.Range) And calibrator.ohms_Mode = Calibrator.OhmsMode.Simulated Then
@@ -731,9 +732,7 @@ Partial Public Class FormMeasure
                                     cal_pt = File_io.translate("DC + Full Scale")
                                 End If
                             Else 'NegNeg
-                                ' Negative nominals land here. So does a positive nominal of
-                                ' exactly a quarter of full scale, since neither test above
-                                ' includes equality.
+                                ' Negative nominals land here.
                                 cal_pt_index = 1
                                 cal_pt = File_io.translate("DC -Full Scale")
                             End If
