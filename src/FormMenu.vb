@@ -75,6 +75,13 @@ Public Class FormMenu
 
         Dim button As GradientFillButton
         Dim i As Integer
+        For i = panelButtons.Controls.Count - 1 To 0 Step -1
+            If TypeOf panelButtons.Controls(i) Is GradientFillButton Then
+                Dim oldButton As Control = panelButtons.Controls(i)
+                panelButtons.Controls.Remove(oldButton)
+                oldButton.Dispose()
+            End If
+        Next
         For i = 0 To 4
             button = New GradientFillButton(12)
             button.StartColor = Color.FromArgb(20, 100, 160)
@@ -166,7 +173,7 @@ Public Class FormMenu
                         Me.PanelInput.Visible = False
                     End If
                 Else
-                    If Val(Me.LabelInput.Text) > 0 Or Me.ListBoxLang.Visible Then
+                    If Val(Me.LabelInput.Text) > 0 Or Me.ListBoxLang.Visible Or (settingPage = settingsPages.CalibratorGPIBAddress And Not Trim(Me.LabelInput.Text) = "") Then
                         If settingPage = settingsPages.GPIB Then
 
                             File_io.create_save_file("gpib_address", Me.LabelInput.Text)
@@ -187,7 +194,7 @@ Public Class FormMenu
                             Me.menuPage = menuPages.SettingsMenu
                             SetMenuPage(menuPages.SettingsMenu)
                             InitialiseMenu()
-                        ElseIf settingPage = settingsPages.calFactorRestore Then
+                        ElseIf settingPage = settingsPages.calFactorRestore And Me.ListBoxLang.SelectedItem IsNot Nothing Then
                             Dim backupFileName As String = Me.ListBoxLang.SelectedItem.ToString
                             settingPage = settingsPages.GPIB
                             Me.PanelInput.Visible = False
@@ -863,9 +870,12 @@ Public Class FormMenu
                 System.IO.Directory.CreateDirectory(LangPath)
             End If
 
-            For Each filePath In System.IO.Directory.GetFiles(LangPath, "*.4000lang")
-                If System.IO.File.Exists(filePath) Then System.IO.File.Delete(filePath)
-            Next
+            If DeleteFiles Then
+                ' Empties the languages.
+                For Each filePath In System.IO.Directory.GetFiles(LangPath, "*.4000lang")
+                    If System.IO.File.Exists(filePath) Then System.IO.File.Delete(filePath)
+                Next
+            End If
 
             ' Loops through each file in the update folder.
             For Each filePath In System.IO.Directory.GetFiles(sourceDIR, "*.4000lang")
@@ -874,6 +884,7 @@ Public Class FormMenu
                 ImportLanguages = True
             Next
         Catch ex As Exception
+            FormMessage.ShowMessage(translate("A problem occurred while importing languages."))
         End Try
     End Function
 
@@ -1517,6 +1528,7 @@ Public Class FormMenu
                 objData.Write(bytes, 0, bytes.Length)
                 objData.Close()
             Catch ex As Exception
+                objData.Close()
                 FormMessage.ShowMessage(translate("Error printing") & " " & ex.ToString)
             End Try
 
@@ -1673,7 +1685,9 @@ Public Class FormMenu
                 Try
                     System.IO.File.Copy(calBackupPath & "\" & backupfilename & calBackupExtension, calFactorPath & "\HFScopeCal" & CalFileExtension, True)
                 Catch ex As Exception
-
+                    Me.PanelUpdate.Visible = False
+                    FormMessage.ShowMessage(translate("An error occurred during calibration factor restore"))
+                    Exit Sub
                 End Try
 
             End If

@@ -195,6 +195,8 @@ Public Class MenuTests
             Keys("K25", "15", "K4")
             Assert.True(WaitFor(Function() Setting("calibrator_gpib_address") = "15"))
             Assert.Equal(New String() {"REPLY:LGPIB 15"}, Logged(m).Where(Function(l) l.StartsWith("REPLY:LGPIB")).ToArray())
+            Keys("K25", "0", "K4") ' address 0 is in range too
+            Assert.True(WaitFor(Function() Setting("calibrator_gpib_address") = "0"))
         Finally
             Rig.Setting("Stored_Passcode") = 0L
             File.Delete(NAND & "/Settings/calibrator_gpib_address.dat")
@@ -253,6 +255,7 @@ Public Class MenuTests
         File.WriteAllBytes(USB & "/Calibrator.exe", exe)
         File.Copy(NAND & "/Languages/deutsch.4000lang", USB & "/deutsch.4000lang", True)
         File.Copy(NAND & "/CalFactors/HFScopeCal.4000cal", USB & "/HFScopeCal.4000cal", True)
+        File.Copy(NAND & "/Languages/deutsch.4000lang", NAND & "/Languages/extra.4000lang", True) ' not on the drive
         Dim before As String() = Directory.CreateDirectory(NAND & "/CalBackup").GetFiles().Select(Function(i) i.FullName).ToArray()
         Dim f As FormMenu = OpenMenu()
         Try
@@ -266,6 +269,7 @@ Public Class MenuTests
             Assert.True(WaitFor(Function() quit, 30000))
             Assert.Equal(exe, File.ReadAllBytes(NAND & "/Update/Calibrator.exe"))
             Assert.True(File.Exists(NAND & "/Languages/deutsch.4000lang"))
+            Assert.True(File.Exists(NAND & "/Languages/extra.4000lang"))
             Assert.Empty(boxes)
             Dim saved As String = Directory.GetFiles(NAND & "/CalBackup").Except(before).Single()
             Assert.StartsWith("SSGBackup-", Path.GetFileName(saved))
@@ -273,6 +277,7 @@ Public Class MenuTests
         Finally
             Rig.Setting("Stored_Passcode") = 0L
             File.Delete(USB & "/deutsch.4000lang") : File.Delete(NAND & "/Update/Calibrator.exe") : File.Delete(USB & "/HFScopeCal.4000cal")
+            File.Delete(NAND & "/Languages/extra.4000lang")
             f.Close()
         End Try
     End Sub
