@@ -20,7 +20,8 @@ Partial Class FormMessage
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormMessage))
-        Me.timer1 = New System.Windows.Forms.Timer()
+        Me.components = New System.ComponentModel.Container()
+        Me.timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.PanelButton = New System.Windows.Forms.Panel()
         Me.lblSupportPage = New System.Windows.Forms.Label()
         Me.pictureWarningTriangle = New System.Windows.Forms.PictureBox()
