@@ -12,6 +12,7 @@ Public Class FormMessage
         msgbox.PanelButton.Width = msgbox.Width - 7
         msgbox.labelInfo.Visible = True
         msgbox.ShowDialog()
+        msgbox.Dispose()
     End Sub
 
     Public Shared Sub ShowDisplayMessage(ByVal message As String)
@@ -20,6 +21,7 @@ Public Class FormMessage
         msgbox.PanelButton.Height = msgbox.Height - 7
         msgbox.PanelButton.Width = msgbox.Width - 7
         msgbox.ShowDialog()
+        msgbox.Dispose()
     End Sub
 
     Public Shared Function ShowYesNo(ByVal message As String) As Boolean
@@ -32,8 +34,10 @@ Public Class FormMessage
         msgbox.ShowDialog()
         ' SelectedButton stays Nothing when serial input closes the box, and that counts as No.
         If Not msgbox.SelectedButton Is Nothing AndAlso msgbox.SelectedButton.Text = translate("Yes") Then
+            msgbox.Dispose()
             Return True
         End If
+        msgbox.Dispose()
         Return False
     End Function
 
@@ -46,8 +50,10 @@ Public Class FormMessage
         msgbox.labelInfo.Visible = True
         msgbox.ShowDialog()
         If Not msgbox.SelectedButton Is Nothing AndAlso msgbox.SelectedButton.Text = translate("Save") Then
+            msgbox.Dispose()
             Return True
         End If
+        msgbox.Dispose()
         Return False
     End Function
 
