@@ -655,7 +655,9 @@ Partial Public Class FormPWM
       If wavesForPicturebox.ContainsKey(pb) Then
         ' DrawLines needs at least two points. A narrower box throws, the Catch absorbs it, and
         ' only the cleared background remains.
-        e.Graphics.DrawLines(New Pen(Color.White), wavesForPicturebox(pb))
+        Using wavePen As New Pen(Color.White)
+          e.Graphics.DrawLines(wavePen, wavesForPicturebox(pb))
+        End Using
       End If
     Catch ex As Exception
       'do nothing
@@ -838,7 +840,9 @@ Partial Public Class FormPWM
 
   Private Sub pictureBoxWaveform_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles pictureBoxWaveform.Paint
     e.Graphics.Clear(Settings.TransBlueColour)
-    e.Graphics.DrawLines(New Pen(Color.White), vwaveform)
+    Using wavePen As New Pen(Color.White)
+      e.Graphics.DrawLines(wavePen, vwaveform)
+    End Using
   End Sub
 
   Private Sub pictureBoxWaveform_Click(ByVal sender As Object, ByVal e As EventArgs) Handles pictureBoxWaveform.Click
@@ -893,7 +897,9 @@ Partial Public Class FormPWM
   End Function
   Private Sub pictureBoxIWaveform_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles pictureBoxIWaveform.Paint
     e.Graphics.Clear(Settings.TransBlueColour)
-    e.Graphics.DrawLines(New Pen(Color.White), iwaveform)
+    Using wavePen As New Pen(Color.White)
+      e.Graphics.DrawLines(wavePen, iwaveform)
+    End Using
 
   End Sub
 
@@ -927,7 +933,7 @@ Partial Public Class FormPWM
     Me.TextBoxMainDigits.Enabled = False
   End Sub
 
-  Private Sub TextBoxMainDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMainDigits.GotFocus
+  Private Sub TextBoxMainDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMainDigits.LostFocus
     Me.TextBoxMainDigits.Enabled = True
   End Sub
 
