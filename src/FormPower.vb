@@ -578,7 +578,7 @@ Public Class FormPower
         Try
             Dim pbox As PictureBox = CType(sender, PictureBox)
             If wavesForPicturebox.ContainsKey(pbox) Then
-                e.Graphics.DrawLines(New Pen(Color.White), wavesForPicturebox(pbox))
+                e.Graphics.DrawLines(Pens.White, wavesForPicturebox(pbox))
             End If
         Catch ex As Exception
 
@@ -755,7 +755,7 @@ Public Class FormPower
     End Function
     Private Sub pictureBoxWaveform_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pictureBoxWaveform.Paint
         e.Graphics.Clear(Settings.TransBlueColour)
-        e.Graphics.DrawLines(New Pen(Color.White), vwaveform)
+        e.Graphics.DrawLines(Pens.White, vwaveform)
     End Sub
     Private Sub pictureBoxWaveform_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictureBoxWaveform.Click
         ' The selector opens only for AC and only when the DDS option is installed.
@@ -806,7 +806,7 @@ Public Class FormPower
 
     Private Sub pictureBoxIWaveform_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pictureBoxIWaveform.Paint
         e.Graphics.Clear(Settings.TransBlueColour)
-        e.Graphics.DrawLines(New Pen(Color.White), iwaveform)
+        e.Graphics.DrawLines(Pens.White, iwaveform)
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
