@@ -1505,7 +1505,7 @@ Public Class FormScope
         TextBoxMainDigits.Enabled = False
     End Sub
 
-    Private Sub TextBoxMainDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMainDigits.GotFocus
+    Private Sub TextBoxMainDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMainDigits.LostFocus
         TextBoxMainDigits.Enabled = True
     End Sub
 
@@ -1513,7 +1513,7 @@ Public Class FormScope
         TextBoxPowerDigits.Enabled = False
     End Sub
 
-    Private Sub TextBoxFreqDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxPowerDigits.GotFocus
+    Private Sub TextBoxFreqDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxPowerDigits.LostFocus
         TextBoxPowerDigits.Enabled = True
     End Sub
 
