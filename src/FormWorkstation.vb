@@ -117,7 +117,6 @@ Public Class FormWorkstation
         ' The cursor starts on the main digits. UpdateNumberDisplay passes this choice to
         ' DigitsString, which decides where the "&" marker goes.
         controlWithFocus = labelMainDigits
-        UpdateNumberDisplay()
 
         AddHandler serialInput.UpdateEvent, AddressOf HandleSerialInputEvent
         listenToSerialInput = True
@@ -138,6 +137,8 @@ Public Class FormWorkstation
         InitialiseAuxMenu()
 
         InitialiseHelpButton()
+
+        UpdateNumberDisplay()
 
     End Sub
 
@@ -1805,9 +1806,10 @@ Public Class FormWorkstation
             TimerReadback.Enabled = False
         End If
 
-        ' Functions 6, 8, 9 and 10 have opened their own forms, and codes 50 and above open
-        ' screens or change settings, so the display is not refreshed for them.
-        If Not selected_function = 6 And Not selected_function = 8 And Not selected_function = 9 And Not selected_function = 10 And selected_function < 50 Then
+        ' Functions 6, 8, 9 and 10 have opened their own forms, function 49 keeps the Remote
+        ' page, and codes 50 and above open screens or change settings, so the display is not
+        ' refreshed for them.
+        If Not selected_function = 6 And Not selected_function = 8 And Not selected_function = 9 And Not selected_function = 10 And Not selected_function = 49 And selected_function < 50 Then
             UpdateNumberDisplay()
         End If
         selected_function = -1
@@ -1992,7 +1994,7 @@ Public Class FormWorkstation
         TextBoxMainDigits.Enabled = False
     End Sub
 
-    Private Sub TextBoxMainDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMainDigits.GotFocus
+    Private Sub TextBoxMainDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxMainDigits.LostFocus
         TextBoxMainDigits.Enabled = True
     End Sub
 
@@ -2001,7 +2003,7 @@ Public Class FormWorkstation
     End Sub
 
 
-    Private Sub TextBoxFreqDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxFreqDigits.GotFocus
+    Private Sub TextBoxFreqDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxFreqDigits.LostFocus
         TextBoxFreqDigits.Enabled = True
     End Sub
 
