@@ -58,11 +58,14 @@ Partial Public Class MainForm
 
             ' The order matters here. InitialiseMenu creates new soft keys with the mono gradient
             ' but no text, SetMenuPage then relabels them for the page already showing, and
-            ' InitialiseAuxMenu rebuilds the aux grid. The aux buttons carry no text until
-            ' SetAuxMenuPage runs.
+            ' InitialiseAuxMenu rebuilds the aux grid. SetAuxMenuPage then relabels the aux
+            ' buttons when the aux panel is showing.
             InitialiseMenu()
             SetMenuPage(menuPage)
             InitialiseAuxMenu()
+            If panelAux.Visible Then
+                SetAuxMenuPage(auxmenuPage)
+            End If
 
         Else
             FormMessage.ShowAutoCloseMessage("Setting Colours to Mono Colour Scheme...", 1, True, False)
@@ -264,12 +267,11 @@ Partial Public Class MainForm
         'Populates all menu buttons
         For k = 0 To menuButtons.Length - 1
 
-            Dim softkeyFont As New Font("Meiryo", 12, FontStyle.Regular)
-
             ' The Meiryo font is applied only when a language is selected and it is not "english"
             ' (case-insensitive). With no language, or English, each key keeps the font it was
             ' created with.
             If Settings.selected_language <> "" And LCase(Settings.selected_language) <> "english" Then
+                If softkeyFont Is Nothing Then softkeyFont = New Font("Meiryo", 12, FontStyle.Regular)
                 menuButtons(k).Font = softkeyFont
             End If
 
@@ -616,8 +618,14 @@ Partial Public Class MainForm
         Dim f As Integer
 
         ' All soft keys are recreated on each call. The old buttons are removed from the panel and
-        ' replaced in menuButtons, and the Click handler is attached only to the new ones.
+        ' replaced in menuButtons, the old ones are disposed, and the Click handler is attached
+        ' only to the new ones.
         panelFunctions.Controls.Clear()
+        For f = 0 To menuButtons.Length - 1
+            If menuButtons(f) IsNot Nothing Then
+                menuButtons(f).Dispose()
+            End If
+        Next
 
         ' menuButtons must already be allocated. Its length fixes how many keys are created, and
         ' the keys are left without text for SetMenuPage to fill.
@@ -722,9 +730,14 @@ Partial Public Class MainForm
         Dim nextButton_Left As Integer
         Dim GridSpacing As Integer = 80
 
-        ' The aux grid is rebuilt from scratch. auxButtonList is replaced by a new list holding
-        ' the same new buttons that are stored in auxmenuButtons.
+        ' The aux grid is rebuilt from scratch and the old buttons are disposed. auxButtonList is
+        ' replaced by a new list holding the same new buttons that are stored in auxmenuButtons.
         panelAux.Controls.Clear()
+        For i = 0 To auxmenuButtons.Length - 1
+            If auxmenuButtons(i) IsNot Nothing Then
+                auxmenuButtons(i).Dispose()
+            End If
+        Next
 
         auxButtonList = New List(Of GradientFillButton)
 

@@ -137,4 +137,5 @@ Partial Public Class MainForm
     ''' type.
     ''' </summary>
     Private auxButtonList As List(Of GradientFillButton)
+    Private softkeyFont As Font
 End Class
