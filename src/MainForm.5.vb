@@ -147,9 +147,9 @@ Partial Public Class MainForm
             ElseIf menuPage = menuPages.ManualCJC Then
                 If button = 3 Then 'accept cj value
                     Try
-                        ' Text that does not parse is dropped by the empty Catch below, which
-                        ' leaves the panel open with no message. Only a parsed value that fails
-                        ' the range check shows the invalid message.
+                        ' Text that does not parse is caught below, which leaves the panel open
+                        ' and shows the invalid message. A parsed value that fails the range
+                        ' check also shows the invalid message.
                         Dim cj_temperature As Double = Double.Parse(LabelMCJ.Text)
                         If Thermocouple.isCJTemperatureValid(cj_temperature) Then
                             calibrator.send_thermocouple_cj_command(False, cj_temperature)
@@ -157,11 +157,18 @@ Partial Public Class MainForm
                             ' been sent.
                             calibrator.thermocouple_auto_cj = False
                             PanelMCJ.Visible = False
+                            showSpecifications()
+                            If calibrator.workstationMode Then
+                                SetMenuPage(menuPages.workstationTC)
+                            Else
+                                SetMenuPage(menuPages.Thermocouple)
+                            End If
                             UpdateNumberDisplay()
                         Else
                             FormMessage.ShowMessage(File_io.translate("Invalid Cold Junction Temperature"))
                         End If
                     Catch ex As Exception
+                        FormMessage.ShowMessage(File_io.translate("Invalid Cold Junction Temperature"))
                     End Try
 
                 ElseIf button = 4 Then 'escape
