@@ -496,7 +496,7 @@ Partial Public Class MainForm
         TextBoxMainDigits.Enabled = False
     End Sub
 
-    Private Sub TextBoxMainDigits_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxMainDigits.GotFocus
+    Private Sub TextBoxMainDigits_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxMainDigits.LostFocus
         TextBoxMainDigits.Enabled = True
     End Sub
 
@@ -504,7 +504,7 @@ Partial Public Class MainForm
         TextBoxFreqDigits.Enabled = False
     End Sub
 
-    Private Sub TextBoxFreqDigits_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxFreqDigits.GotFocus
+    Private Sub TextBoxFreqDigits_LostFocus(sender As Object, e As System.EventArgs) Handles TextBoxFreqDigits.LostFocus
         TextBoxFreqDigits.Enabled = True
     End Sub
 
