@@ -134,6 +134,7 @@ Friend Class GPIBControl
 
         Dim response As String = ""
 
+        close()
         port = New SerialPort(Settings.GPIBSerialportName)
         port.BaudRate = 9600
         ' WriteLine ends every command with CR, and ReadLine waits up to the 10 s timeout for a
@@ -199,8 +200,7 @@ Friend Class GPIBControl
     End Function
 
     ''' <summary>
-    ''' Unparsable text gives 0. An exception from read falls through without a Return and also
-    ''' gives 0.
+    ''' Unparsable text gives 0. An exception from read is passed on to the caller.
     ''' </summary>
     Public Function readValue() As Decimal
         Try
@@ -213,6 +213,7 @@ Friend Class GPIBControl
                 Return 0
             End Try
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
@@ -283,9 +284,10 @@ Public Class KeypadInput
         Else
 
             ' Only one decimal point is allowed per number.
-            If digit.Equals(".") AndAlso digits.Contains(".") Then Return
+            Dim current As String = If(unit = "", digits, second_digits)
+            If digit.Equals(".") AndAlso current.Contains(".") Then Return
 
-            If digits.Length < MAXDIGITS Then
+            If current.Length < MAXDIGITS Then
                 ' Once a unit is chosen, further digits build the second value.
                 If unit = "" Then
                     digits = digits & digit
@@ -388,7 +390,7 @@ Friend Class MiniCircuitsSSG
             Dim ssgPort As Integer = 4950
             Dim PCListensOnPort As Integer = 4951
 
-            Dim udpClient As New UdpClient(PCListensOnPort)
+            Using udpClient As New UdpClient(PCListensOnPort)
             Dim LocateSSGMessage As Byte() = Encoding.UTF8.GetBytes("MCL_SSG?")
             Dim signalgeneratorEndpoint As New IPEndPoint(IPAddress.Broadcast, ssgPort)
 
@@ -416,6 +418,7 @@ Friend Class MiniCircuitsSSG
                 ssgAddress = Nothing
             End If
             udpClient.Close()
+            End Using
         Catch ex As Exception
             FormMessage.ShowMessage(File_io.translate("An issue occurred while initialising High Bandwidth Module"))
         End Try
@@ -431,7 +434,7 @@ Friend Class MiniCircuitsSSG
     Public Function sendCommand(ByVal command As String) As String
         Dim returnMsg As String = ""
         Try
-            Dim urlString As String = "http://192.168.1.171/COMMAND=" & command
+            Dim urlString As String = "http://" & Settings.signalGeneratorIPAddress.ToString() & "/COMMAND=" & command
             Dim webRequest1 As WebRequest = WebRequest.Create(urlString)
             Threading.Thread.Sleep(500) ' Sleep for 1/2 second while waiting for a response 
             Dim webResponse As WebResponse = webRequest1.GetResponse()
@@ -454,7 +457,7 @@ Friend Class MiniCircuitsSSG
         ' The correction uses LastFreq, so setFrequency must run first. Only a change in the
         ' requested level resends, so a new frequency alone does not resend a corrected level.
         Dim adjamp As Decimal = outputCorrection(ampl, LastFreq)
-        If (ampl <> LastAmplitude) Then sendCommand(":PWR:" & adjamp)
+        If (ampl <> LastAmplitude) Then sendCommand(":PWR:" & (ampl + adjamp))
         LastAmplitude = ampl
     End Sub
     Public Sub setOutput(ByVal [on] As Boolean)
@@ -469,8 +472,8 @@ Friend Class MiniCircuitsSSG
 
     ''' <summary>
     ''' Bilinear interpolation over the cal table. Rows are the ssgCalFrequencies points and columns
-    ''' are the ssgCalLevels points. The result is the interpolated table entry itself, not the
-    ''' level plus an offset, and setAmplitude sends it as is.
+    ''' are the ssgCalLevels points. The result is the interpolated table entry itself, an offset
+    ''' that the callers add to the level.
     ''' </summary>
     Public Shared Function outputCorrection(ByVal level As Decimal, ByVal frequency As Decimal) As Decimal
         If Not ssgCorrectionsLoaded Then LoadSSGCorrections()
@@ -546,7 +549,7 @@ Friend Class MiniCircuitsSSG
         Dim rows As String()
         Dim headers As String()
         Dim strs As String()
-        Dim sr As StreamReader
+        Dim sr As StreamReader = Nothing
         Try
 
         If System.IO.File.Exists(fullFilePath) Then
@@ -587,11 +590,12 @@ Friend Class MiniCircuitsSSG
                     ssgCorrectionArray(rowIndex, colIndex) = Value
                 Next
             Next
-            saveSSGCalfactors()
             ssgCorrectionsLoaded = True
+            saveSSGCalfactors()
         End If
 
     Catch ex As Exception
+        If sr IsNot Nothing Then sr.Close()
         FormMessage.ShowAutoCloseMessage("Error - " & ex.ToString, 5, False, False)
     End Try
     End Sub
