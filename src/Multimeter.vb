@@ -89,9 +89,9 @@ Class Multimeter
     Try
       Dim recText As String = GetSingleReading()
       Try
-        ' Double.Parse uses the current culture. The Double-to-Decimal step throws for values
+        ' Double.Parse uses the invariant culture. The Double-to-Decimal step throws for values
         ' beyond Decimal's range, and that case also returns 0.
-        Dim recValue As Decimal = CDec(Double.Parse(recText))
+        Dim recValue As Decimal = CDec(Double.Parse(recText, System.Globalization.CultureInfo.InvariantCulture))
         Return recValue
       Catch ex As Exception
         Return 0 'return zero if not a number
@@ -249,7 +249,7 @@ Class Multimeter
           Case Is <= 30.1
             Range = "30"
           Case Else
-            Range = "1"
+            Range = "30"
         End Select
 
       Case ProcedureItem.TestFuncs.ACI
@@ -279,7 +279,7 @@ Class Multimeter
           Case Is <= 30.1
             Range = "30"
           Case Else
-            Range = "1"
+            Range = "30"
         End Select
 
       Case ProcedureItem.TestFuncs.OHM
@@ -305,7 +305,7 @@ Class Multimeter
           Case Is <= 1000010000
             Range = "1E9"
           Case Else
-            Range = "100E6"
+            Range = "1E9"
         End Select
 
       ' Temperature and PRT functions leave Range empty here, and the Case Else below then sends
