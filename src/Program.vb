@@ -36,6 +36,7 @@ NotInheritable Class Program
     End Enum
 
     Public Shared Sub Main()
+        Dim hstate As IntPtr = IntPtr.Zero
         Try
             ' Numbers sent to the instruments and read from them use "." as the decimal point, as
             ' the keypad does, on every thread and whatever the culture's own number format.
@@ -44,8 +45,8 @@ NotInheritable Class Program
             Globalization.CultureInfo.DefaultThreadCurrentCulture = numberCulture
             Threading.Thread.CurrentThread.CurrentCulture = numberCulture
             ' Holds the backlight device "BKL1:" at D1 while the program runs. The handle is
-            ' released only after the main form closes.
-            Dim hstate As IntPtr = SetPowerRequirement("BKL1:", CInt(CEDEVICE_POWER_STATE.D1), 1, IntPtr.Zero, 0)
+            ' released after the main form closes, or when start-up fails.
+            hstate = SetPowerRequirement("BKL1:", CInt(CEDEVICE_POWER_STATE.D1), 1, IntPtr.Zero, 0)
             Dim f As New FormStartup
             f.lblVersionNum.Text = Settings.versionNumber
             f.Show()
@@ -187,12 +188,13 @@ NotInheritable Class Program
             f.DisplayStartText(File_io.translate("Starting") & "...")
             scopeBandwidthThread.Join()
             System.Threading.Thread.Sleep(1000)
-            ' Blocks until the main form closes. Only then is the start-up form closed and the
-            ' power requirement released.
+            ' Blocks until the main form closes. Only then is the start-up form closed and, on
+            ' this path, the power requirement released.
             Application.Run(New MainForm(transmitter, serialInput, meterTransmitter, serialInputDMM))
             f.Close()
             Dim value As Integer = ReleasePowerRequirement(hstate)
         Catch
+            If Not hstate.Equals(IntPtr.Zero) Then ReleasePowerRequirement(hstate)
             FormMessage.ShowAutoCloseMessage("StartupForm Error", 1, True, False)
         End Try
     End Sub
