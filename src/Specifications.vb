@@ -1292,15 +1292,18 @@ Friend Class Specifications
 							_set = Convert.ToDecimal(SpecificationArray(38, p))
 							flr = NumConv.Convert_To_Base(SpecificationArray(38, f))
 						Case Is < 45
+							_set = Convert.ToDecimal(SpecificationArray(39, p))
+							flr = NumConv.Convert_To_Base(SpecificationArray(39, f))
+						Case Is < 1000
 							_set = Convert.ToDecimal(SpecificationArray(40, p))
 							flr = NumConv.Convert_To_Base(SpecificationArray(40, f))
-						Case Is < 1000
+						Case Is < 5000
 							_set = Convert.ToDecimal(SpecificationArray(41, p))
 							flr = NumConv.Convert_To_Base(SpecificationArray(41, f))
-						Case Is < 5000
+						Case Is < 10000
 							_set = Convert.ToDecimal(SpecificationArray(42, p))
 							flr = NumConv.Convert_To_Base(SpecificationArray(42, f))
-						Case Is <= 10000
+						Case Is <= 30000
 							_set = Convert.ToDecimal(SpecificationArray(43, p))
 							flr = NumConv.Convert_To_Base(SpecificationArray(43, f))
 						Case Else
