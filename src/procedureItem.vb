@@ -254,7 +254,7 @@ Class ProcedureItem 'class for a step in a test procidure
     Public Overrides Function ToString() As String
         Return _
             Formatting.FormatNumberWithPrefix(testNominal, 4) & CalibratorLimits.unitString(testUnit) & " " & _
-            Formatting.FormatNumberWithPrefix(testResult, 4) & CalibratorLimits.unitString(testUnit) & " (" & Percent_Tolerance.ToString("P2") & ") "
+            Formatting.FormatNumberWithPrefix(testResult, 4) & CalibratorLimits.unitString(testUnit) & " (" & (Percent_Tolerance() / 100).ToString("P2") & ") "
     End Function
 
     ''' <summary>
