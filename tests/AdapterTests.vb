@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Modes = Calibrator.CalibratorLimits.AdapterModes
 
-''' <summary>The adapter jobs (JOBS.md §3, AD1-AD12): FormAdapterMeasure and MainForm's adapter entries.</summary>
+''' <summary>The adapter jobs: FormAdapterMeasure and MainForm's adapter entries.</summary>
 Public Class AdapterTests
     Private Shared dmmInput As SerialInput
     Private Shared dmm As Global.Calibrator.Calibrator

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Service calibration (FormCalibration, FormHelp): JOBS.md CA1-CA11, opened as MainForm.start_cal_mode opens it.</summary>
+''' <summary>Service calibration (FormCalibration, FormHelp), opened as MainForm.start_cal_mode opens it.</summary>
 Public Class CalibrationTests
     Implements IDisposable
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' MainForm's jobs (JOBS.md §2), run as Program.Main runs the form: keys through the panel FIFO,
+''' MainForm's jobs, run as Program.Main runs the form: keys through the panel FIFO,
 ''' touches as clicks on its soft keys and aux grid, child forms returning through
 ''' ResumeWhenOtherFormCloses / start_function_mode.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Procedures (JOBS.md §6, MN1-MN3, MN5): FormFileLoader and FormMeasure joined as MainForm joins
+''' Procedures: FormFileLoader and FormMeasure joined as MainForm joins
 ''' them, driven by front-panel lines through the FIFO, against the stand-in's calibrator (COM6)
 ''' and multimeter (COM7). Message boxes are answered by a timer, as a user would touch them.
 ''' </summary>

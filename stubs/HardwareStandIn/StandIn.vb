@@ -143,7 +143,7 @@ Module StandIn
         Return CInt(Decimal.Round(v * CDec(10 ^ e))).ToString("X8") & e.ToString("X2")
     End Function
 
-    ' The CHKSTATE? answer (PROTOCOL.md 1.5): flags, range, value, frequency, then the adapter, PWM
+    ' The CHKSTATE? answer: flags, range, value, frequency, then the adapter, PWM
     ' or power block.
     Function Status() As String
         Dim flags As Integer = If(outputOn, 1, 0) Or If(negGnd, 2, 0) Or If(ohmMode = 1, 4, 0) Or If(ohmMode = 2, 8, 0) Or
@@ -186,7 +186,7 @@ Module StandIn
         End SyncLock
     End Sub
 
-    ' One command of PROTOCOL.md 1.3/1.4: a query returns its answer, a fire command Nothing.
+    ' One command: a query returns its answer, a fire command Nothing.
     Function Answer(ByVal c As String) As String
         Dim n As String = If(c.Length > 1, c.Substring(1), "")
         Select Case True
