@@ -1509,11 +1509,11 @@ Public Class FormScope
         TextBoxMainDigits.Enabled = True
     End Sub
 
-    Private Sub TextBoxFreqDigits_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxPowerDigits.GotFocus
+    Private Sub TextBoxPowerDigits_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxPowerDigits.GotFocus
         TextBoxPowerDigits.Enabled = False
     End Sub
 
-    Private Sub TextBoxFreqDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxPowerDigits.LostFocus
+    Private Sub TextBoxPowerDigits_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxPowerDigits.LostFocus
         TextBoxPowerDigits.Enabled = True
     End Sub
 
