@@ -147,10 +147,9 @@ Partial Public Class FormAdapterMeasure
             Loop
 
             adapterValue = Val(adapterReading)
-            ' Readings other than thermocouple readings are shown as a magnitude, as in
-            ' GetAdapterReading. Thermocouple temperatures keep their sign.
-            If Not CalibratorLimits.isTCMeasureRange(calibrator.Range) Then adapterValue = Math.Abs(adapterValue)
 
+            ' Thermocouple temperatures keep their sign. Other readings are shown as a magnitude,
+            ' as in GetAdapterReading.
             If CalibratorLimits.isTCMeasureRange(calibrator.Range) Then
                 AdapterNumberFormat = "###0.00"
 
@@ -163,6 +162,7 @@ Partial Public Class FormAdapterMeasure
                     AdapterUnits = "°F"
                 End If
             Else
+                adapterValue = Math.Abs(adapterValue)
                 Select Case active_adapter_mode
 
                     Case CalibratorLimits.AdapterModes.picoamp_measure
