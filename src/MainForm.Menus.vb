@@ -621,11 +621,7 @@ Partial Public Class MainForm
         ' replaced in menuButtons, the old ones are disposed, and the Click handler is attached
         ' only to the new ones.
         panelFunctions.Controls.Clear()
-        For f = 0 To menuButtons.Length - 1
-            If menuButtons(f) IsNot Nothing Then
-                menuButtons(f).Dispose()
-            End If
-        Next
+        DisposeButtons(menuButtons)
 
         ' menuButtons must already be allocated. Its length fixes how many keys are created, and
         ' the keys are left without text for SetMenuPage to fill.
@@ -720,6 +716,15 @@ Partial Public Class MainForm
     End Function
 
 
+    ''' <summary>
+    ''' Disposes the buttons a rebuild replaces. Slots not yet filled are Nothing and are skipped.
+    ''' </summary>
+    Private Shared Sub DisposeButtons(ByVal oldButtons As Control())
+        For Each oldButton As Control In oldButtons
+            If oldButton IsNot Nothing Then oldButton.Dispose()
+        Next
+    End Sub
+
     Private Sub InitialiseAuxMenu()
         '''''''''''''''''''''''''''''''''''''''''''''
         'Creates new buttons for the Aux function menu page - one for each function
@@ -733,11 +738,7 @@ Partial Public Class MainForm
         ' The aux grid is rebuilt from scratch and the old buttons are disposed. auxButtonList is
         ' replaced by a new list holding the same new buttons that are stored in auxmenuButtons.
         panelAux.Controls.Clear()
-        For i = 0 To auxmenuButtons.Length - 1
-            If auxmenuButtons(i) IsNot Nothing Then
-                auxmenuButtons(i).Dispose()
-            End If
-        Next
+        DisposeButtons(auxmenuButtons)
 
         auxButtonList = New List(Of GradientFillButton)
 
