@@ -15,6 +15,9 @@ Public Class CalibratorPort
     ' This flag behaves as a mutex, and thereby blocks the dataReceived thread to prevent any reads interfering with this
 
     Private read_lock As Boolean
+    ' Held while read_lock is set and for each unprompted read, so a read under way ends before a
+    ' command is written, and no read starts once read_lock is set.
+    Private ReadOnly port_lock As New Object
 
     Public Sub New(ByVal handler As SerialInput, ByVal portname As String)
         Dim my_port As New SerialPort
@@ -53,11 +56,17 @@ Public Class CalibratorPort
         ' read the reply itself.
         If Not read_lock Then
             Try
-                serial_reply = port.ReadLine()
-                serialHandler.SerialCommand(serial_reply)
+                ' The line is read under port_lock but handled outside it, as the handler may
+                ' send a command itself. A command's exchange may have taken the waiting bytes.
+                Dim line As String
+                SyncLock port_lock
+                    If read_lock Or port.BytesToRead = 0 Then Return
+                    line = port.ReadLine()
+                End SyncLock
+                serialHandler.SerialCommand(line)
 
-                If (Settings.debug_mode And serial_reply <> "") Then
-                    Settings.cmds = Settings.cmds + "IN >" + serial_reply + vbCrLf
+                If (Settings.debug_mode And line <> "") Then
+                    Settings.cmds = Settings.cmds + "IN >" + line + vbCrLf
 
                 End If
             Catch time As System.InvalidOperationException
@@ -93,7 +102,9 @@ Public Class CalibratorPort
 
         ' Set before the buffers are discarded and the command written, so the event handler
         ' cannot take the reply first.
-        read_lock = True 'to stop the data_received event method from activating
+        SyncLock port_lock
+            read_lock = True 'to stop the data_received event method from activating
+        End SyncLock
         serial_reply = ""
         Try
 
