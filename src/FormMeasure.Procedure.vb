@@ -83,11 +83,13 @@ Partial Public Class FormMeasure
         'Show the DMM readback screen after consulting the DMM software version with another screen displayed
         If procedure.MeasurePresent = True Then
             ' The search page and Show/DoEvents run before detection so the prompt is painted
-            ' before the blocking wait. Any softkey pressed on this page closes the form.
+            ' before the blocking wait. Any softkey pressed on this page closes the form, which
+            ' ends the wait and the set-up here.
             SetMenuPage(menuPages.dmm_search)
             Me.Show()
             Application.DoEvents()
             detect_dmm_com_7()
+            If IsDisposed Then Return
             dmm_init()
             If IsProcedure Then DisplayMenu() Else DisplayFinish()
         End If
@@ -115,9 +117,9 @@ Partial Public Class FormMeasure
     Private Sub detect_dmm_com_7()
         Dim timer12 As Integer = 0
         ' This loop has no timeout and does not return until a port, or a file in the working folder,
-        ' named exactly "COM7" exists.
+        ' named exactly "COM7" exists, or a softkey has closed the form.
         ' Sleep plus DoEvents keeps the form painting while the two labels blink once per second.
-        While Not com7_exists()
+        While Not com7_exists() And Not IsDisposed
             panel_connect_dmm.Visible = True
             Call Thread.Sleep(1000)
             label_hide_1.Visible = Not label_hide_1.Visible
@@ -137,6 +139,7 @@ Partial Public Class FormMeasure
             Application.DoEvents()
             timer12 += 1
         End While
+        If IsDisposed Then Return
         panel_connect_dmm.Visible = False
         ' The meter link is 9600 baud, 8 data bits, no parity, 1 stop bit, lines ending in CR, and
         ' reads time out after 10 seconds.

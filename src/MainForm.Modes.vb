@@ -363,6 +363,8 @@ Partial Public Class MainForm
     Private Sub start_procedure_mode(ByVal heading As String)
         Try
             Dim formMeasure As New FormMeasure(calibrator, serialInput, calibrator_dmm, serialInput_dmm, Settings.selectedProcedure, heading)
+            ' A softkey on the meter search page closes the form before it is returned.
+            If formMeasure.IsDisposed Then ResumeWhenOtherFormCloses() : Return
             Me.listenToSerialInput = False
             formMeasure.RunOnClose(AddressOf Me.ResumeWhenOtherFormCloses)
             formMeasure.Show()

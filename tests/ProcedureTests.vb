@@ -204,6 +204,42 @@ Public Class ProcedureTests
     End Sub
 
     <Fact>
+    Public Sub CancelOnTheMeterSearchPageReturnsToTheProcedureList()
+        Choose(OpenList(True), "DC Voltage Measure Check")
+        Dim main As New MainForm(Cal, serialInput, Cal, New SerialInput)
+        StopTimers(main)
+        main.Show()
+        File.Move("COM7", "COM7.away")
+        ' The meter comes back after 20 s, so a search that Cancel does not end still ends.
+        Dim back As New System.Threading.Timer(Sub(s) File.Move("COM7.away", "COM7"), Nothing, 20000, Timeout.Infinite)
+        Dim touch As New System.Windows.Forms.Timer With {.Interval = 1500}
+        AddHandler touch.Tick, Sub()
+                                   For Each fm As FormMeasure In Application.OpenForms.OfType(Of FormMeasure)().ToList()
+                                       Dim cancel As Control = Ctl(fm, "panelButtons").Controls.Cast(Of Control)().First(Function(b) b.Text = "Cancel")
+                                       GetType(Control).GetMethod("OnClick", NonPublic).Invoke(cancel, New Object() {EventArgs.Empty})
+                                   Next
+                               End Sub
+        Try
+            Dim watch As Stopwatch = Stopwatch.StartNew()
+            touch.Start()
+            Setting("selected_function") = 53 ' as FormFileLoader leaves it; MainForm opens FormMeasure
+            main.ResumeWhenOtherFormCloses()
+            Assert.True(watch.ElapsedMilliseconds < 15000)
+            Assert.Empty(Application.OpenForms.OfType(Of FormMeasure)())
+            Assert.Contains(Application.OpenForms.OfType(Of FormFileLoader)(), Function(l) l.Visible)
+        Finally
+            touch.Stop()
+            back.Dispose()
+            If Not File.Exists("COM7") Then File.Move("COM7.away", "COM7")
+            RemoveHandler serialInput.UpdateEvent, AddressOf main.HandleSerialInputEvent
+            For Each l As FormFileLoader In Application.OpenForms.OfType(Of FormFileLoader)().ToList()
+                l.Close()
+            Next
+            main.Close() : main.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AdjustTestWritesTheNewCalFactor()
         Temp(CStr(Setting("ProcPath")) & "\hpr adjust.4000proc", TestLine(0, "1", 1, "3", 2, "1", 3, "0", 4, "1V DC Adjust", 5, "1", 8, "0.001", 14, "1", 18, "5", 19, "6", 23, "1", 24, "10", 28, "10", 32, "UUT:r2/O1.0006V/S0"))
         Dim p As Object = Choose(OpenList(True), "hpr adjust")
