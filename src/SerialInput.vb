@@ -377,7 +377,7 @@ Public Class SerialInput
 
         ElseIf command.Contains("CLOCK")
             If command.Contains("?")
-                Dim timeformat = "YYYY-MM-DD,HH:mm:ss"
+                Dim timeformat = "yyyy-MM-dd,HH:mm:ss"
                 calibrator.send_reply(Now.ToString(timeformat))
             End If
 
@@ -511,7 +511,6 @@ Public Class SerialInput
                 esr_send += 128
             End If
 
-            esr_send = 1
             calibrator.send_reply(esr_send.ToString())
             ' Reading the register clears the power-on flag.
             ErrorCodes.ESR_PON = False
@@ -889,7 +888,7 @@ Public Class SerialInput
 		Dim freq As Integer
 		Dim tmd As Integer
 		' Cyvonia specific commands are dealt with here
-		If (Microsoft.VisualBasic.AscW(command(0)) = Asc("a") And command.Length >= 1)
+		If (Microsoft.VisualBasic.AscW(command(0)) = Asc("a") And command.Length >= 1 And Not command.Contains("adapter"))
             tmd = System.Convert.ToInt16(command.Substring(1))
             ' Only "a0" to "a2" are forwarded. Other numbers are dropped, and non-numeric text
             ' throws.
@@ -1147,7 +1146,7 @@ Public Class SerialInput
             Return True
         End If
 
-        If Microsoft.VisualBasic.AscW(command(0)) = Asc("G")
+        If Microsoft.VisualBasic.AscW(command(0)) = Asc("G") And Not command.Contains("GPIB")
             ' Parse errors are swallowed, so a bad "G" gets no reply. "G1" sets waveform 1, "G2"
             ' to "G4" set impedance 0 to 2, and any other number sets waveform 0.
             Try
@@ -1290,7 +1289,7 @@ Public Class SerialInput
             ' Digits 1 to 8 and type letters are both accepted. Outside thermocouple ranges the
             ' command is ignored without a reply.
             If CalibratorLimits.isThermocoupleRange(calibrator.Range) Then
-                Select Case command(1)
+                Select Case If(command.Contains("TC_TYPE"), command.Remove(0, 8), command(1))
                     Case "1", "K" : calibrator.send_thermocouple_type_command("K", True)
                     Case "2", "J" : calibrator.send_thermocouple_type_command("J", True)
                     Case "3", "T" : calibrator.send_thermocouple_type_command("T", True)
@@ -1497,8 +1496,8 @@ Public Class SerialInput
 			Else
 				If command.Contains("GPIB_ADDR")
 
-					If command.Length > 8
-						Settings.calibratorGpibAddress = (System.Convert.ToInt16(command.Substring(8)))
+					If command.Length > 9
+						Settings.calibratorGpibAddress = (System.Convert.ToInt16(command.Substring(9)))
 						calibrator.set_GPIB_address(Settings.calibratorGpibAddress)
 					Else
 						calibrator.send_reply(Settings.calibratorGpibAddress.ToString())

@@ -86,13 +86,23 @@ Public Class RemoteTests
         Has("K1|P123|Y|REPLY:FCAL21,123,", sent)
         Has("U|REPLY:F" & New String("1"c, 28) & "|REPLY:F*1", sent)
         Has("B1|REPLY:F*0|*RST|S1|REPLY:F*0", sent)
+        ' Adapter and GPIB keywords start with a dispatch letter; TC_TYPE takes the letter after it.
+        Dim address As Object = Setting("calibratorGpibAddress")
+        Try
+            sent = String.Join("|", Remote(1, "adaptermode0", "adapterrange1", "GPIBADDR12", "GPIBADDR", "GPIB_ADDR13", "GPIB_ADDR", "r98", "TC_TYPE J", "TC_TYPE K"))
+        Finally
+            Setting("calibratorGpibAddress") = address
+            File.Delete("/NANDFlash/Settings/calibrator_gpib_address.dat")
+        End Try
+        Has("adaptermode0|CHKSTATE?|adapterrange1|REPLY:LGPIB 12|REPLY:F12|REPLY:LGPIB 13|REPLY:F13|r98|LJ", sent)
+        Has("LK", sent)
     End Sub
 
     <Fact>
     Public Sub IdentityModeSetsOutputAndAnswersStatusQueries()
         Cal.reset()
         Setting("remoteErrorCode") = 0
-        Dim sent As List(Of String) = Remote(2, "OUT 1.5V", "OUT?", "OUT 1V,1000HZ", "OUT?", "OPER", "FUNC?", "STBY", "*RST", "FUNC?", "ERR?", "*SRE 32", "*STB?")
+        Dim sent As List(Of String) = Remote(2, "OUT 1.5V", "OUT?", "OUT 1V,1000HZ", "OUT?", "OPER", "FUNC?", "STBY", "*RST", "FUNC?", "ERR?", "*SRE 32", "*STB?", "CLOCK?", "*CLS", "*ESR?")
         Dim all As String = String.Join("|", sent)
         Has("r2|O1.5|CHKSTATE?", all)
         Has("REPLY:F1.5000000E+00,V,0,0,0.000E+00", all)
@@ -100,6 +110,7 @@ Public Class RemoteTests
         Has("REPLY:F1.0000000E+00,V,0,0,1.000E+03", all)
         Has("S0|CHKSTATE?|REPLY:FACV|S1|CHKSTATE?|r1", all)
         Has("REPLY:FDCV|REPLY:F0,""No Error""|REPLY:F32", all)
+        Assert.Matches("REPLY:F\d{4}-\d\d-\d\d,\d\d:\d\d:\d\d\|REPLY:F0$", all)
     End Sub
 
     <Fact>
