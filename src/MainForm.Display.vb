@@ -727,7 +727,7 @@ Partial Public Class MainForm
             Try
                 If calibrator.MainDigits.offset <> 0D And Settings.ShowOffset And (CalibratorLimits.isVoltageRange(calibrator.Range) Or CalibratorLimits.isCurrentRange(calibrator.Range)) Then
                     Me.panelOffset.Visible = True
-                    Me.LabelRefVal.Text = calibrator.MainDigits.formattedOffsetforDisplay(calibrator.Range, False, False)
+                    Me.LabelOffsetValue.Text = calibrator.MainDigits.formattedOffsetforDisplay(calibrator.Range, False, False)
                 Else
                     Me.panelOffset.Visible = False
                 End If
