@@ -21,6 +21,8 @@ Public Class FormDataInput
         labelHeading.Text = Heading
         LabelInfo.Text = Info
         LabelInputTitle.Text = InputTitle
+        LabelInputTitle.Visible = True
+        LabelInput.Visible = True
 
 
         Dim names As String() = {"Cancel", "OK"}
